@@ -909,6 +909,8 @@ L7:
             Form3.DataGridView2.ColumnCount = groupe_width_max + 2
         End If
         Form3.DataGridView2.CurrentCell = Form3.DataGridView2(0, Form3.DataGridView2.RowCount - 1)
+        ' Mono's grid refuses a row with more values than columns.
+        ReDim Preserve yo(Form3.DataGridView2.ColumnCount - 1)
         Form3.DataGridView2.Rows.Add(yo)
         FileClose(1)
         set_u_folder()
@@ -935,7 +937,7 @@ L7:
 LL0:
             ' Picks the first free name: "(結果)name.jpg", then "(結果)name-1.jpg", "-2" and so on.
             If Dir(tmp_folder & "\(結果)" & jpg_name) = "" Then
-                My.Forms.Form2.pctSource.Image.Save(tmp_folder & "\(結果)" & jpg_name, System.Drawing.Imaging.ImageFormat.Jpeg)
+                My.Forms.Form2.pctSource.Image.Save((tmp_folder & "\(結果)" & jpg_name).Replace("\", Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
                 ListBox3.Items.Add(tmp_folder & "\(結果)" & jpg_name)
                 GoTo L12
             Else

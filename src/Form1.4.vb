@@ -316,7 +316,7 @@ kill_end:
                         ' example, frame 0 of scan.tif becomes 1-scan.jpg. Single-frame images
                         ' take the other branch and are never saved here, even with CheckBox1
                         ' ticked.
-                        pctSource.Image.Save(l_local_folder & "\" & RTrim(LTrim(Str(frame + 1))) & "-" & System.IO.Path.GetFileNameWithoutExtension(current_file_name) & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                        pctSource.Image.Save((l_local_folder & "\" & RTrim(LTrim(Str(frame + 1))) & "-" & System.IO.Path.GetFileNameWithoutExtension(current_file_name) & ".jpg").Replace("\", Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
 
                     End If
                 End If

@@ -55,7 +55,7 @@ Partial Public Class Form1
                     Form4.Label1.Text = "読取結果画像は保存されていません"
                 End If
                 ' Bitmap.FromFile keeps the file open while the image is in use.
-                Form4.PictureBox1.Image = Bitmap.FromFile(tmp)
+                Form4.PictureBox1.Image = Bitmap.FromFile(tmp.Replace("\", IO.Path.DirectorySeparatorChar))
                 Form4.Label2.Visible = False
                 Form4.Panel1.Visible = True
                 Form4.Button1.Enabled = False

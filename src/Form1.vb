@@ -32,6 +32,14 @@ Partial Public Class Form1
     Dim mark_sheet_no As Integer
     Dim tate_su_0 As Integer
     Dim yoko_su_0 As Integer
+    Dim def_black As Integer
+    Dim chk_flg As Boolean
+    Dim di As Integer
+    Dim dj As Integer
+    Dim id_kosu As Integer
+    Dim groupe_count As Integer
+    Dim count_i As Integer
+    Dim user_id As String
 
     ''' <summary>
     ''' Reads ten cells: columns 1 to 7 of row tate_su - 1, then columns 5 to 7 of row tate_su. Each

@@ -454,7 +454,7 @@ line1:
 
     End Sub
 
-    Private Sub set_ini_file()
+    Public Sub set_ini_file()
         Dim str(100) As String
         Dim ini_fname As String
         ini_fname = Form1.Label22.Text
@@ -480,9 +480,9 @@ line1:
         For i = 9 To 12
             str(i) = "1"
         Next
-        If Dialog3.CheckBox3.Checked = False Then str(9) = "0"
-        If Dialog3.CheckBox4.Checked = False Then str(10) = "0"
-        If Dialog3.CheckBox1.Checked = False Then str(11) = "0"
+        If Dialog3.CheckBox1.Checked = False Then str(9) = "0"
+        If Dialog3.CheckBox2.Checked = False Then str(10) = "0"
+        If Dialog3.CheckBox3.Checked = False Then str(11) = "0"
         If Dialog3.CheckBox4.Checked = False Then str(12) = "0"
         ' ファイルを閉じる 
         FileClose(1)

@@ -1,0 +1,27 @@
+Option Strict On
+Option Explicit On
+
+Namespace My.Resources
+
+    '厳密に型指定されたリソース クラスです。
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    resourceMan = New Global.System.Resources.ResourceManager("RakurakuMarkSheet.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property marktitle() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("marktitle"), System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace
