@@ -830,10 +830,10 @@ L6:
                     groupe_width_max = groupe_width_max + 1
 
                     d12 = RTrim(LTrim(d12))
-                    ' With CheckBox6, a blank answer becomes "(B)". With CheckBox5, two or more
-                    ' marks become Label24's text.
+                    ' With CheckBox6, a blank answer becomes Label26's text. With CheckBox5, two or
+                    ' more marks become Label24's text.
                     If CheckBox6.Checked = True And Len(d12) = 0 Then
-                        d12 = "(B)"
+                        d12 = Label26.Text
                     ElseIf CheckBox5.Checked = True And Len(d12) >= 2 Then
                         d12 = Label24.Text
                     End If
@@ -852,6 +852,11 @@ L6:
                 Else
                     groupe_width_max = groupe_width_max + 1
                     d12 = RTrim(LTrim(d12))
+                    If CheckBox6.Checked = True And Len(d12) = 0 Then
+                        d12 = Label26.Text
+                    ElseIf CheckBox5.Checked = True And Len(d12) >= 2 Then
+                        d12 = Label24.Text
+                    End If
                     yo(groupe_width_max) = d12
                     jj = groupe_(i)
                     x_sa = 2

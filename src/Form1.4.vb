@@ -579,7 +579,7 @@ kill_end:
         fs1 = New FileStream(flodr_name, FileMode.Open)
         fs2 = New FileStream(namida, FileMode.Create)
         ReDim b(fs1.Length - 1)
-        ReDim d(fs1.Length - 100000)
+        ReDim d(fs1.Length - 100001)
         moji_retu = ""
 
 
@@ -675,7 +675,7 @@ hh2:
         ' The workbook part starts at byte offset 100000 of the package.
         o = 100001
 
-        For i = o To file_lecng - 1
+        For i = o To file_lecng
             d(i - o) = b(i - 1)
 
         Next

@@ -149,6 +149,8 @@ Partial Public Class Form1
 
             '180度回転
 
+            ' libgdiplus here crashes when it turns a 24-bit bitmap, so a 32-bit copy is turned.
+            img = New Bitmap(img)
             img.RotateFlip(RotateFlipType.Rotate180FlipNone)
             ' Reassigning and refreshing makes the picture box show the turned bitmap.
             Form2.pctSource.Image = img
@@ -161,7 +163,9 @@ Partial Public Class Form1
             If Contine_flg = False Then
 
                 ' Neither pattern matched, so the image is turned 90 degrees.
+                img = New Bitmap(img)
                 img.RotateFlip(RotateFlipType.Rotate90FlipNone)
+                Form2.pctSource.Image = img
 
                 rotat = 1
             End If

@@ -31,14 +31,17 @@ Public Module App
     End Sub
 
     ''' <summary>Starts the program as at its start (Form1 with the licence dialog, answered
-    ''' with Cancel), or sets it back to a new project (ini_).</summary>
-    Public Sub Fresh()
+    ''' with Cancel), or sets it back to a new project (ini_) with the default settings; a
+    ''' restart keeps the settings file.</summary>
+    Public Sub Fresh(Optional restart As Boolean = False)
         If host Is Nothing Then
             If Directory.Exists(Work) Then Directory.Delete(Work, True)
             Directory.CreateDirectory(Work)
             If Directory.Exists(DataFolder) Then Directory.Delete(DataFolder, True)
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "org_mark_sheet_data_0001.txt"), Path.Combine(Work, "org_mark_sheet_data_0001.txt"))
             Directory.SetCurrentDirectory(Work)
+            ' Mono's file dialog warns when the Desktop folder is missing.
+            Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
             Dim ready As New ManualResetEvent(False)
             Dim t As New Thread(Sub()
                                     host = New Form
@@ -51,8 +54,13 @@ Public Module App
             t.SetApartmentState(ApartmentState.STA)
             t.Start()
             ready.WaitOne()
+        ElseIf Not restart Then
+            File.Delete(DataFolder & "/mark_sheet_data_0000.txt")
         End If
         Ui(Sub()
+               For Each stray In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Visible).ToList()
+                   stray.DialogResult = DialogResult.Cancel ' a dialog that an earlier failure left open
+               Next
                If F1.Visible Then F1.ini_() Else F1.Show()
                Forms.Dialog2.Button2.PerformClick()
            End Sub)
@@ -78,6 +86,7 @@ Public Module App
                 f = Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso Not done.Contains(x)))
             Loop
             done.Add(f)
+            Thread.Sleep(300) ' lets the dialog finish showing before it is answered
             seen.Add(Ui(Function() Said(f)))
             Ui(Sub() answer(f))
         Next
@@ -96,6 +105,12 @@ Public Module App
     Private Function All(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(All(k)))
     End Function
+
+    ''' <summary>Clicks a control as the mouse does (a check box toggles), or raises another
+    ''' of its On... events.</summary>
+    Public Sub Click(c As Control, Optional what As String = "OnClick", Optional e As EventArgs = Nothing)
+        c.GetType().GetMethod(what, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {If(e, EventArgs.Empty).GetType()}, Nothing).Invoke(c, {If(e, EventArgs.Empty)})
+    End Sub
 
     ''' <summary>Presses the button of that caption (Yes, No, OK, Cancel, Open, Save).</summary>
     Public Function Press(caption As String) As Action(Of Form)
