@@ -242,6 +242,7 @@ errorhandler:
         ListBox1.Items.Clear()
         ListBox2.Items.Clear()
         ListBox3.Items.Clear()
+        ListBox4.Items.Clear()
         def_drv = CurDir()
         program_data_folder = def_drv.Substring(0, 1) + ":\easymarksheet"
         Dialog5.Label1.Text = program_data_folder
@@ -513,7 +514,9 @@ errorhandler3:
         If siyou Or sp_siyou Then
             SetWindowPos(Dialog2.Handle.ToInt32, -1, 0, 0, 0, 0, 1)
             SetWindowPos(Me.Handle.ToInt32, -2, 0, 0, 0, 0, 67)
-            Me.Enabled = False
+            ' Mono never gives mouse input to a form first shown disabled: at the start,
+            ' Form1_Shown disables it instead.
+            If Not ini_flg Then Me.Enabled = False
             Dialog2.Left = Me.Left + Me.Width / 2
             Dialog2.Top = Me.Top + Me.Height / 2
             Dialog2.Show()

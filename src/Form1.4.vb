@@ -142,6 +142,10 @@ Partial Public Class Form1
 
     End Sub
 
+    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        If Dialog2.Visible Then Me.Enabled = False
+    End Sub
+
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dialog5.Label1.Text = "none"
         form3_show()

@@ -7,10 +7,15 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub Button1_shows_the_results_grid()
-        ReadOne()
+    Public Sub Button1_shows_the_results_grid_and_its_help_picture()
+        Fresh()
+        Ui(Sub() Click(F1.CheckBox4))
+        Act(Sub() F1.Button3.PerformClick(), Pick(Sheet("g.png", "314", {"1"})), Press("OK"))
+        Assert.Equal("3,1,4,1", Row(1, 1))
         Ui(Sub() F1.Button1.PerformClick())
         Assert.True(Ui(Function() F3.Visible))
+        Ui(Sub() Click(F3.LinkLabel1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing)))
+        Assert.True(Ui(Function() F3.Panel3.Visible AndAlso F3.PictureBox1.Image IsNot Nothing))
         Ui(Sub() F3.Button1.PerformClick())
     End Sub
 
