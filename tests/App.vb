@@ -89,11 +89,14 @@ Public Module App
             Thread.Sleep(300) ' lets the dialog finish showing before it is answered
             seen.Add(Ui(Function() Said(f)))
             Ui(Sub() answer(f))
-            ' A file dialog may still be filling its list and clear the typed name: answer again.
-            For i = 1 To 50
+            ' A file dialog may still be filling its list and clear the typed name, or be shown anew
+            ' just after it closed: while it stays open alone, answer it again.
+            Dim gone = 0
+            For i = 1 To 100
                 Thread.Sleep(100)
-                If ar.IsCompleted OrElse Not Ui(Function() f.Visible) Then Exit For
-                If i Mod 10 = 0 AndAlso Ui(Function() Application.OpenForms.Cast(Of Form).All(Function(x) x Is f OrElse Not (x.Modal AndAlso x.Visible))) Then Ui(Sub() answer(f))
+                If ar.IsCompleted OrElse gone = 3 Then Exit For
+                gone = If(Ui(Function() f.Visible), 0, gone + 1)
+                If gone = 0 AndAlso i Mod 10 = 0 AndAlso Ui(Function() Application.OpenForms.Cast(Of Form).All(Function(x) x Is f OrElse Not (x.Modal AndAlso x.Visible))) Then Ui(Sub() answer(f))
             Next
         Next
         If Not ar.AsyncWaitHandle.WaitOne(120000) Then Throw New Exception("still running; seen: " & String.Join(" | ", seen))
