@@ -86,7 +86,9 @@ Public Module App
                 f = Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso Not done.Contains(x)))
             Loop
             done.Add(f)
-            Thread.Sleep(300) ' lets the dialog finish showing before it is answered
+            ' Lets the dialog finish showing (a file dialog fills its list on another thread and
+            ' hangs when answered before that) before it is answered.
+            Thread.Sleep(If(f.GetType().Name = "DialogForm", 1500, 300))
             seen.Add(Ui(Function() Said(f)))
             Ui(Sub() answer(f))
             ' A file dialog may still be filling its list and clear the typed name, or be shown anew
