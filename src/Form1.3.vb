@@ -92,6 +92,7 @@ errorhandler:
             ElseIf reply = Windows.Forms.DialogResult.No Then
                 e.Cancel = False
             Else
+                e.Cancel = True
                 save_end_flg = True
                 Form3.Show()
                 Form3.save_data()

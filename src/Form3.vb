@@ -286,10 +286,12 @@ line4:
         save_flg = True
         ' When a save was asked for on exit, all forms are closed and End stops the program right
         ' after a successful write.
+        ' Form1 is closed last: Mono disposes a form at once when Close is called inside its own
+        ' FormClosing, and Form3's FormClosing still uses Form1.
         If Form1.save_end_flg = True Then
-            Form1.Close()
             Form2.Close()
             Me.Close()
+            Form1.Close()
             End
         End If
     End Sub

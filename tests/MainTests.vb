@@ -176,6 +176,8 @@ Public Class MainTests
         Assert.True(Ui(Function() F1.Visible))
         Act(Sub() F1.Button3.PerformClick(), Pick(Sheet("e.png", "123", {"1"})), Press("OK"))
         Dim folder = Ui(Function() F1.TextBox6.Text).Replace("\", "/")
+        Act(Sub() F1.終了EToolStripMenuItem.PerformClick(), Press("Yes"), Press("Cancel"))
+        Assert.True(Ui(Function() F1.Visible AndAlso F1.cng_flg))
         Act(Sub() F1.終了EToolStripMenuItem.PerformClick(), Press("Cancel"))
         Assert.True(Ui(Function() F1.Visible))
         Act(Sub() F1.終了EToolStripMenuItem.PerformClick(), Press("No"))
