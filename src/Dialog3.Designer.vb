@@ -93,6 +93,7 @@ Partial Class Dialog3
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "CSV出力オプション"
+        Me.TopMost = True
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -71,6 +71,7 @@ Public Class Dialog5
         buffer = ""
         If System.IO.File.Exists(ret) Then
             retu_haba = Form3.DataGridView2.ColumnCount
+            ListBox1.Items.Clear()
             FileOpen(1, ret, OpenMode.Input)
             Do While Not (EOF(1))
                 ' Input splits at commas as well as line breaks, so a label holding a comma loads
@@ -124,6 +125,9 @@ error_end:
         OpenFileDialog1.Filter = "表示文字列セットファイル(*.ttl)|*.ttl"
         SaveFileDialog1.Filter = "表示文字列セットファイル(*.ttl)|*.ttl"
         Label1.Text = Form1.Label34.Text
+        ' Mono ignores the callers' SetWindowPos(HWND_TOPMOST); without this a Dialog5 shown again
+        ' stays below a Form3 made anew by a new project.
+        TopMost = True
     End Sub
 
     '保存

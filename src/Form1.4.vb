@@ -425,7 +425,7 @@ kill_end:
         ini_()
         ToolStripMenuItem1.Enabled = True
         ToolStripMenuItem1.Text = "表示文字列セットファイル"
-        LinkLabel1.Text = "読取"
+        Dialog5.LinkLabel1.Text = "読取"
         Dialog5.LinkLabel1.Enabled = True
     End Sub
 

@@ -123,6 +123,14 @@ Public Module App
         c.GetType().GetMethod(what, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {If(e, EventArgs.Empty).GetType()}, Nothing).Invoke(c, {If(e, EventArgs.Empty)})
     End Sub
 
+    ''' <summary>Clicks a link as the mouse does, pressing and releasing on its text: a link
+    ''' whose text is not laid out has nothing to click.</summary>
+    Public Sub ClickLink(l As LinkLabel)
+        Dim at As New MouseEventArgs(MouseButtons.Left, 1, l.Width \ 3, l.Height \ 2, 0)
+        Click(l, "OnMouseDown", at)
+        Click(l, "OnMouseUp", at)
+    End Sub
+
     ''' <summary>Presses the button of that caption (Yes, No, OK, Cancel, Open, Save).</summary>
     Public Function Press(caption As String) As Action(Of Form)
         Return Sub(f) All(f).OfType(Of Button).First(Function(b) b.Text = caption).PerformClick()
