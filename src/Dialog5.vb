@@ -142,7 +142,7 @@ error_end:
         SaveFileDialog1.Filter = "表示文字列セットファイル(*.ttl)|*.ttl"
         If Form3.DataGridView2.RowCount <= 2 Then
             MsgBox("保存する情報がありません。")
-            Me.Hide()
+            me_hide()
             Exit Sub
         End If
 
