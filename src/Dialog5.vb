@@ -39,8 +39,7 @@ Public Class Dialog5
         Form3.Panel1.Enabled = True
         '最前面表示にする
         SetWindowPos(Me.Handle.ToInt32, HWND_NOTOPMOST, 0, 0, 0, 0, SWP_NOMOVE Or SWP_NOSIZE Or SWP_SHOWWINDOW)
-        ' Without SWP_NOMOVE this call also moves Form3 to screen position 0,0.
-        SetWindowPos(Form3.Handle.ToInt32, HWND_TOPMOST, 0, 0, 0, 0, SWP_NOSIZE)
+        SetWindowPos(Form3.Handle.ToInt32, HWND_TOPMOST, 0, 0, 0, 0, SWP_NOMOVE Or SWP_NOSIZE)
 
         Form3.Show()
         Form3.Enabled = True
@@ -74,9 +73,8 @@ Public Class Dialog5
             ListBox1.Items.Clear()
             FileOpen(1, ret, OpenMode.Input)
             Do While Not (EOF(1))
-                ' Input splits at commas as well as line breaks, so a label holding a comma loads
-                ' as two items.
-                Input(1, buffer)
+                ' One label per line, as save_hyoujimoi writes them.
+                buffer = LineInput(1)
                 ListBox1.Items.Add(buffer)
             Loop
         Else
@@ -88,6 +86,7 @@ nomal_end:
         ' Fewer than three labels are rejected and nothing in the grid changes.
         If ListBox1.Items.Count() <= 2 Then
             MsgBox("データが無いか不足しています。")
+            ListBox1.Items.Clear()
             Exit Sub
         End If
         ' The grid is only ever widened here, never narrowed, so columns past the loaded labels
@@ -105,6 +104,7 @@ nomal_end:
 error_end:
         MsgBox("ファイルエラー（読み取りできませんでした。)")
         FileClose()
+        ListBox1.Items.Clear()
         On Error GoTo 0
     End Sub
 

@@ -187,9 +187,9 @@ ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
                 str_data = str_data + vbCrLf
             Next
             My.Computer.Clipboard.SetText(str_data)
+            str_data = "選択されたデータをクリップボードにコピーしました。"
+            MsgBox(str_data)
         End If
-        str_data = "選択されたデータをクリップボードにコピーしました。"
-        MsgBox(str_data)
     End Sub
 
     Sub save_data()
@@ -273,7 +273,7 @@ Line3:
                 Print(1, str1 + ",")
             End If
             For i = 1 To DataGridView2.ColumnCount - 1
-                If Dialog3.CheckBox4.Checked = False And i = 1 Then GoTo line4
+                If Dialog3.CheckBox4.Checked = False And i = 0 Then GoTo line4
                 str1 = """" + DataGridView2.Item(i, j).Value + """"
                 Print(1, str1 + ",")
 line4:
@@ -344,7 +344,7 @@ line2:
                 ' The new mark string is padded with underscores and cut to the old header's
                 ' length, so positions still line up. With old "12345" and new "ABC", the header
                 ' becomes "ABC__".
-                str_kk2 = cmbo_str + "____________________________"
+                str_kk2 = cmbo_str.PadRight(Len(str_kk3), "_"c)
                 str_kk2 = str_kk2.Substring(0, Len(str_kk3))
                 DataGridView2(ii, 0).Value = str_kk2
 

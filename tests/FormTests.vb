@@ -38,6 +38,9 @@ Public Class FormTests
         lines = File.ReadAllLines(csv & "2")
         Assert.StartsWith("""↓ファイル名", lines(0))
         Assert.StartsWith("""" & Path.Combine(Work, "s314.png") & """,""3""", lines(1))
+        Ui(Sub() Forms.Dialog3.CheckBox4.Checked = False)
+        Act(Sub() F1.読取データ保存WToolStripMenuItem.PerformClick(), Pick(csv & "3"), Press("OK"))
+        Assert.StartsWith("""3"",""1"",""4""", File.ReadAllLines(csv & "3")(1))
     End Sub
 
     <Fact>
@@ -123,10 +126,22 @@ Public Class FormTests
         File.WriteAllLines(few, {"X", "Y"})
         Dim seen = Act(Sub() ClickLink(Forms.Dialog5.LinkLabel1), Pick(few), Press("OK"))
         Assert.Equal("データが無いか不足しています。", seen.Last())
+        Assert.Equal(0, Ui(Function() Forms.Dialog5.ListBox1.Items.Count))
         Act(Sub() ClickLink(Forms.Dialog5.LinkLabel1), Pick(ttl))
         Assert.Equal(labels(1) & ",QRST", Ui(Function() F3.DataGridView2(1, 0).Value & "," & F3.DataGridView2(21, 0).Value))
         Ui(Sub() ClickLink(Forms.Dialog5.LinkLabel3))
         Assert.False(Ui(Function() Forms.Dialog5.Visible))
+        ' A label longer than a new mark string and its padding takes that string, padded.
+        Dim longer = Path.Combine(Work, "long.ttl")
+        labels(22) = "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ"
+        File.WriteAllLines(longer, labels)
+        Ui(Sub() F1.ToolStripMenuItem1.PerformClick())
+        Act(Sub() ClickLink(Forms.Dialog5.LinkLabel1), Pick(longer))
+        Ui(Sub() ClickLink(Forms.Dialog5.LinkLabel3))
+        ClickHeader(22)
+        Ui(Sub() F3.TextBox1.Text = "AB")
+        Act(Sub() F3.Button7.PerformClick(), Press("OK"))
+        Assert.Equal("AB" & New String("_"c, 34), Ui(Function() CStr(F3.DataGridView2(22, 0).Value)))
     End Sub
 
     <Fact>
