@@ -43,6 +43,7 @@ Partial Public Class Form1
 
         henkan_flg = True
         mark_str_prv = Label32.Text
+        If Len(Label32.Text) < 2 Then mark_str_prv = "1234567890ABCDEFGHIJKLMNOPQRSTU"
         GC.Collect()
         'フォルダーを除いたファイル名を求める()
         fnamR = Path.GetFileName(fnam)
@@ -70,6 +71,7 @@ Partial Public Class Form1
             Dim map_Bitmap As New Bitmap(map_Image.Width, map_Image.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
             render = Graphics.FromImage(map_Bitmap)
             render.DrawImage(map_Image, map_rec)
+            render.Dispose()
             My.Forms.Form2.pctSource.Image = map_Bitmap
             My.Forms.Form2.pctSource.Refresh()
             Me.pctSource.Image = map_Bitmap
@@ -98,7 +100,7 @@ Partial Public Class Form1
             pixel_b = Int(color1.R)
             midoriB = Int(color1.B)
             midoriG = Int(color1.G)
-            color2 = Int((midoriB + midoriG + midoriB) / 3)
+            color2 = Int((pixel_b + midoriG + midoriB) / 3)
             idb(i) = color2
         Next
         '左側の縁を読む()
@@ -113,7 +115,7 @@ Partial Public Class Form1
             idb(100 + i) = color2
         Next
         'ソートします()
-        For i = 101 To 200
+        For i = 1 To 200
             For jj = i + 1 To 200
                 color2 = idb(i)
                 If color2 < idb(jj) Then
@@ -193,7 +195,7 @@ L0:
                     pixel_b = Int(color1.R)
                     midoriB = Int(color1.B)
                     midoriG = Int(color1.G)
-                    color2 = Int((midoriB + midoriG + midoriB) / 3)
+                    color2 = Int((pixel_b + midoriG + midoriB) / 3)
                     If color2 < black_border Then
                         'ここが黒い枠
                         Exit For
@@ -223,7 +225,7 @@ L0:
                     pixel_b = Int(color1.R)
                     midoriB = Int(color1.B)
                     midoriG = Int(color1.G)
-                    color2 = Int((midoriB + midoriG + midoriB) / 3)
+                    color2 = Int((pixel_b + midoriG + midoriB) / 3)
                     If color2 < black_border Then
                         'ここが黒い枠
                         Exit For
@@ -573,7 +575,7 @@ L4:
             ' values and count_i mark_y values.
             mark_str_prv = Label32.Text
             If Len(Label32.Text) < 2 Then
-                mark_str_prv = "1234567890ABCDEFGHIJKLMOPQRSTU"
+                mark_str_prv = "1234567890ABCDEFGHIJKLMNOPQRSTU"
             End If
             ' Sheets below 512, except 293, use a fixed 74 by 34 grid.
             If mark_sheet_no <> 293 And mark_sheet_no < 512 Then

@@ -324,7 +324,7 @@ errorhandler4:
                     End If
                     Resume errorhandler5
 errorhandler5:
-                    On Error GoTo 0
+                    On Error GoTo errorhandler
                     If Val(s) > Val(s9) Then
                         FileClose(1)
                         FileOpen(1, s1, OpenMode.Output)

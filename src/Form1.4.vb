@@ -188,7 +188,7 @@ Partial Public Class Form1
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         GroupBox2.Visible = False
         Button4.Text = "設定パネル表示"
-        Me.Width = GroupBox2.Left + GroupBox2.Width * 1.2
+        Me.Width = GroupBox2.Left
     End Sub
 
     Private Sub LinkLabel5_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -229,6 +229,7 @@ Partial Public Class Form1
 
         rvalue = OpenFileDialog1.ShowDialog()
         If rvalue = System.Windows.Forms.DialogResult.Cancel Then
+            WriteSensitivity.Dispose()
             Exit Sub
         End If
 
@@ -272,7 +273,7 @@ Partial Public Class Form1
             ' number and retries. On Error GoTo 0 then lets later errors surface normally.
             On Error GoTo geboku
 retry_kill:
-            If Dir(program_data_folder & "\test" & RTrim(LTrim(Str(kk))) & ".jpg") = "test.jpg" Then
+            If Dir(program_data_folder & "\test" & RTrim(LTrim(Str(kk))) & ".jpg") = "test" & RTrim(LTrim(Str(kk))) & ".jpg" Then
                 Kill(program_data_folder & "\test" & RTrim(LTrim(Str(kk))) & ".jpg")
             End If
             GoTo kill_end
@@ -382,6 +383,7 @@ kill_end:
         読取データ保存WToolStripMenuItem.Enabled = True
         Form2.Visible = False
         Form2.pctSource.Image = Nothing
+        WriteSensitivity.Dispose()
 
     End Sub
 
@@ -615,6 +617,7 @@ kill_end:
 gg:
         MsgBox("ファイルが破損しているか、誤ったファイルです")
         FileClose()
+        brIn.Close()
         On Error GoTo 0
         Me.Cursor = Cursors.Default
         Exit Sub
@@ -627,6 +630,7 @@ h:
 gg2:
         MsgBox("ファイルが破損しているか、誤ったファイルです")
         FileClose()
+        brIn.Close()
         On Error GoTo 0
         Me.Cursor = Cursors.Default
         Exit Sub

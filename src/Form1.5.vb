@@ -55,6 +55,7 @@ Partial Public Class Form1
                     Form4.Label1.Text = "読取結果画像は保存されていません"
                 End If
                 ' Bitmap.FromFile keeps the file open while the image is in use.
+                If Form4.PictureBox1.Image IsNot Nothing Then Form4.PictureBox1.Image.Dispose()
                 Form4.PictureBox1.Image = Bitmap.FromFile(tmp.Replace("\", IO.Path.DirectorySeparatorChar))
                 Form4.Label2.Visible = False
                 Form4.Panel1.Visible = True
@@ -76,7 +77,7 @@ Form4_not_loaded:
 
     Private Sub ListBox1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListBox1.MouseDoubleClick
         ' ListBox4 runs parallel to ListBox1 by index.
-        MsgBox(ListBox4.Items(ListBox1.SelectedIndex))
+        If ListBox1.SelectedIndex >= 0 Then MsgBox(ListBox4.Items(ListBox1.SelectedIndex))
 
     End Sub
 
@@ -93,6 +94,7 @@ Form4_not_loaded:
                 Form4.PictureBox1.Top = 0
                 Form4.PictureBox1.Left = 0
 
+                If Form4.PictureBox1.Image IsNot Nothing Then Form4.PictureBox1.Image.Dispose()
                 Form4.PictureBox1.Image = Bitmap.FromFile(ListBox1.Items(ListBox1.SelectedIndex))
                 Form4.Label2.Visible = False
                 Form4.Panel1.Visible = True
@@ -250,8 +252,8 @@ Form4_not_loaded:
         Dim wk_hos As String
         Dim wk_len As Integer
 
-        ' TextBox9 must hold an integer, because CInt fails on anything else.
-        wk_len = CInt(TextBox9.Text)
+        ' Val gives 0 for an empty or non-numeric TextBox9.
+        wk_len = Val(TextBox9.Text)
         wk_hos = mark_char
         'ComboBox1とTextBox8は二者択一
         If ComboBox1.SelectedIndex = -1 Then

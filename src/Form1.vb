@@ -306,7 +306,7 @@ Partial Public Class Form1
                 pixel_B = Int(c.B)
                 pixel_G = Int(c.G)
 
-                px = Int((pixel_B + pixel_G + pixel_B) / 3)
+                px = Int((pixel_R + pixel_G + pixel_B) / 3)
                 If px <= black_border + 10 Then kuro_pixel = kuro_pixel + 1
             Next
         Next
@@ -561,8 +561,8 @@ ERROR_RETURN:
             For num = 0 To pctSource.Width - 1
                 yy = num * k + l
 
-                ' Points whose y falls past the bottom edge are skipped.
-                If yy < pctSource.Height Then
+                ' Points whose y falls outside the box are skipped.
+                If yy > -0.5 And yy < pctSource.Height - 0.5 Then
                     img.SetPixel(num, yy, Color.Red)
                 End If
             Next
@@ -593,7 +593,7 @@ ERROR_RETURN:
 
         m_g = PictureBox1.CreateGraphics
         dlg_result = OpenFileDialog1.ShowDialog
-        If dlg_result = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If dlg_result = Windows.Forms.DialogResult.Cancel Then m_g.Dispose() : Exit Sub
 
         For img_num = 0 To OpenFileDialog1.FileNames.Length() - 1
 
@@ -609,6 +609,7 @@ ERROR_RETURN:
                 ' Lets each frame paint before the next one is drawn.
                 Application.DoEvents()
             Next
+            m_Bitm.Dispose()
         Next
 
         m_g.Dispose()

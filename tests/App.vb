@@ -149,9 +149,10 @@ Public Module App
     ''' Draws a sheet for the shipped layout (sheet 1): a white page with the black frame at the
     ''' outer edge of the 74 by 34 grid, the orientation cells, the sheet number, ID digits (ID
     ''' digit k, value v at column 1 + 2k, row 3 + v) and answers (question q, choice c at column
-    ''' 18 + 2c, row 1 + 2q; answers(q - 1) lists the marked choices). Returns its path.
+    ''' 18 + 2c, row 1 + 2q; answers(q - 1) lists the marked choices, filled with ink). Returns
+    ''' its path.
     ''' </summary>
-    Public Function Sheet(name As String, id As String, answers As String(), Optional turn As Boolean = False, Optional sheetNo As Integer = 1) As String
+    Public Function Sheet(name As String, id As String, answers As String(), Optional turn As Boolean = False, Optional sheetNo As Integer = 1, Optional ink As Brush = Nothing) As String
         Dim b As New Bitmap(1600, 1140)
         Using g = Graphics.FromImage(b)
             g.Clear(Color.White)
@@ -160,7 +161,8 @@ Public Module App
                 g.FillRectangle(Brushes.Black, 60, 1077, 1480, 3)
                 g.FillRectangle(Brushes.Black, 60, 60, 3, 1020)
                 g.FillRectangle(Brushes.Black, 1537, 60, 3, 1020)
-                Dim cell = Sub(c As Integer, r As Integer) g.FillRectangle(Brushes.Black, 60 + (c - 1) * 20 + 3, 60 + (r - 1) * 30 + 4, 14, 22)
+                Dim brush = Brushes.Black
+                Dim cell = Sub(c As Integer, r As Integer) g.FillRectangle(brush, 60 + (c - 1) * 20 + 3, 60 + (r - 1) * 30 + 4, 14, 22)
                 cell(1, 34) : cell(3, 34) : cell(4, 34)
                 For i = 0 To 9
                     If (sheetNo >> i And 1) = 1 Then cell(If(i < 7, i + 1, i - 2), If(i < 7, 33, 34))
@@ -168,6 +170,7 @@ Public Module App
                 For k = 1 To id.Length
                     cell(1 + 2 * k, 3 + Val(id(k - 1)))
                 Next
+                brush = If(ink, Brushes.Black)
                 For q = 1 To answers.Length
                     For Each c In answers(q - 1)
                         cell(18 + 2 * Val(c), 1 + 2 * q)

@@ -89,6 +89,7 @@ Public Class MainTests
         Ui(Sub()
                F1.Button10.PerformClick()
                F1.ComboBox1.SelectedIndex = 5
+               F1.TextBox9.Text = ""
            End Sub)
         Dim seen = Act(Sub() F1.Button8.PerformClick(), Press("OK"))
         Assert.Equal({"データ部分（ID欄を除いたマーク部分）の出力文字列を変更しました。"}, seen)

@@ -6,12 +6,19 @@ Public Class ReadTests
     <Fact>
     Public Sub Button3_reads_chosen_sheets_into_the_grid()
         Fresh()
-        Dim seen = Read(Sheet("a.png", "314", {"1", "2", "3", "4", "1"}), Sheet("b.png", "907", {"4", "3", "2", "1", "2"}))
+        ' The third sheet is answered in blue ink and has a black title box above its frame.
+        Dim titled As New Bitmap(Sheet("c.png", "128", {"2", "", "4", "1", "3"}, ink:=New SolidBrush(Color.FromArgb(50, 50, 255))))
+        Using g = Graphics.FromImage(titled)
+            g.FillRectangle(Brushes.Black, 310, 11, 175, 26)
+        End Using
+        titled.Save(Path.Combine(Work, "title.png"))
+        Dim seen = Read(Sheet("a.png", "314", {"1", "2", "3", "4", "1"}), Sheet("b.png", "907", {"4", "3", "2", "1", "2"}), Path.Combine(Work, "title.png"))
         Assert.Equal("全てのファイルの読取が終了しました。", seen.Last())
         Assert.Equal("3,1,4,1,2,3,4,1", Row(1))
         Assert.Equal("9,0,7,4,3,2,1,2", Row(2))
+        Assert.Equal("1,2,8,2,,4,1,3", Row(3))
         Assert.EndsWith("a.png", Ui(Function() CStr(F3.DataGridView2(0, 1).Value)))
-        Assert.Equal(2, Ui(Function() F1.ListBox2.Items.Count))
+        Assert.Equal(3, Ui(Function() F1.ListBox2.Items.Count))
     End Sub
 
     <Fact>
@@ -48,6 +55,10 @@ Public Class ReadTests
                            Click(F1.ListBox1, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
                        End Sub, Press("OK"))
         Assert.Equal({"天地が判別できません。"}, seen)
+        Assert.Empty(Act(Sub()
+                             F1.ListBox1.SelectedIndex = -1
+                             Click(F1.ListBox1, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 150, 0))
+                         End Sub))
     End Sub
 
     <Fact>
