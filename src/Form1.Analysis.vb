@@ -10,10 +10,10 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub bunseki(ByVal fnam As String)
         Dim z As Integer
-        Dim wk_int As Integer, midoriB As Integer
+        Dim wk_int As Integer, pixel_B As Integer
         Dim kijun_kuroido As Double
         Dim bitmap1 As System.Drawing.Bitmap, lp_dr As System.Drawing.Bitmap
-        Dim w_mark As Integer, color2 As Integer, midoriR As Integer, k_k As Integer
+        Dim w_mark As Integer, color2 As Integer, black_heikin As Integer, k_k As Integer
         Dim color1 As Color
         Dim kuro_hindo2(10000)
         Dim kaiten_flg As Boolean
@@ -22,7 +22,7 @@ Partial Public Class Form1
         Dim kuroido As Double, white_level As Integer, bg_kuroido As Double
         Dim fnamR As String, jpg_name As String, fmt As String
         Dim render As Graphics
-        Dim midoriG As Integer
+        Dim pixel_G As Integer
         Dim end_flg As Boolean
         Dim mark_str_prv As String, mark_str As String
         Dim tmpx As Object
@@ -35,7 +35,7 @@ Partial Public Class Form1
         Dim black_hindo As Integer, mojiretu_count As Integer, mark_sheet_no_in As Integer
         Dim max_color As Object, hosei As Object
         Dim lp_dr_PixelFormat As System.Drawing.Imaging.PixelFormat
-        Dim p_y As Integer, pixel_b As Integer
+        Dim p_y As Integer, pixel_R As Integer
         Dim lin1 As New String("."c, 100)
         Dim sei_count As Integer, tokuten_ritu As Double, ev As String, d12 As String
         Dim p_x As Integer, x_min2 As Double, x_max2 As Double, yy As Integer, y_min2 As Double, y_max2 As Double
@@ -97,10 +97,10 @@ Partial Public Class Form1
             p_x = (i Mod 25) * bitmap1.Width / 250 + 0.2 * bitmap1.Width
             p_y = bitmap1.Height / 80 + Int(i / 25) * bitmap1.Height / 250
             color1 = bitmap1.GetPixel(p_x, p_y)
-            pixel_b = Int(color1.R)
-            midoriB = Int(color1.B)
-            midoriG = Int(color1.G)
-            color2 = Int((pixel_b + midoriG + midoriB) / 3)
+            pixel_R = color1.R
+            pixel_B = color1.B
+            pixel_G = color1.G
+            color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
             idb(i) = color2
         Next
         '左側の縁を読む()
@@ -108,10 +108,10 @@ Partial Public Class Form1
             p_x = bitmap1.Width / 80 + Int(i / 25) * bitmap1.Width / 250
             p_y = (i Mod 25) * bitmap1.Height / 250 + 0.2 * bitmap1.Height
             color1 = bitmap1.GetPixel(p_x, p_y)
-            pixel_b = Int(color1.R)
-            midoriB = Int(color1.B)
-            midoriG = Int(color1.G)
-            color2 = Int((pixel_b + midoriG + midoriB) / 3)
+            pixel_R = color1.R
+            pixel_B = color1.B
+            pixel_G = color1.G
+            color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
             idb(100 + i) = color2
         Next
         'ソートします()
@@ -135,9 +135,9 @@ Partial Public Class Form1
         p_x = bitmap1.Width * 0.25
         yy = bitmap1.Width * 0.003
         mid_y = bitmap1.Height * 0.5
-        midoriR = 255
-        ' If no pixel darker than 100 is found, 0/0 gives NaN. Storing NaN in midoriR raises an
-        ' error, so control jumps to L0 with midoriR still 255. A GetPixel outside the image also
+        black_heikin = 255
+        ' If no pixel darker than 100 is found, 0/0 gives NaN. Storing NaN in black_heikin raises an
+        ' error, so control jumps to L0 with black_heikin still 255. A GetPixel outside the image also
         ' lands there.
         On Error GoTo L0
         Dim linex_youso(40) As Integer
@@ -150,20 +150,20 @@ Partial Public Class Form1
             ' of the height down to the middle.
             For p_y = bitmap1.Height * Val(Me.TextBox1.Text) / 100 To mid_y
                 color1 = bitmap1.GetPixel(p_x + i * yy, p_y)
-                pixel_b = Int(color1.R)
-                midoriB = Int(color1.B)
-                midoriG = Int(color1.G)
-                color2 = Int((pixel_b + midoriG + midoriB) / 3)
+                pixel_R = color1.R
+                pixel_B = color1.B
+                pixel_G = color1.G
+                color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
                 If color2 < 100 Then
                     black_goukei = black_goukei + color2
                     black_hindo = black_hindo + 1
                 End If
             Next
         Next
-        midoriR = black_goukei / black_hindo
+        black_heikin = black_goukei / black_hindo
 L0:
         On Error GoTo L10
-        def_black = midoriR
+        def_black = black_heikin
         ' black_border sits TextBox7 percent of the way from the measured black up to white. For
         ' example, black 40, white 220 and 50% give 40 + 0.5*180 = 130.
         black_border = Val(Me.TextBox7.Text) * (white_level - def_black) / 100 + def_black
@@ -192,10 +192,10 @@ L0:
                 ' recorded as the edge.
                 For jj = y_min To y_max
                     color1 = bitmap1.GetPixel(i, jj)
-                    pixel_b = Int(color1.R)
-                    midoriB = Int(color1.B)
-                    midoriG = Int(color1.G)
-                    color2 = Int((pixel_b + midoriG + midoriB) / 3)
+                    pixel_R = color1.R
+                    pixel_B = color1.B
+                    pixel_G = color1.G
+                    color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
                     If color2 < black_border Then
                         'ここが黒い枠
                         Exit For
@@ -222,10 +222,10 @@ L0:
                 ' Scans upward. If nothing dark is found, y_max-1 is recorded.
                 For jj = y_min To y_max Step -1
                     color1 = bitmap1.GetPixel(i, jj)
-                    pixel_b = Int(color1.R)
-                    midoriB = Int(color1.B)
-                    midoriG = Int(color1.G)
-                    color2 = Int((pixel_b + midoriG + midoriB) / 3)
+                    pixel_R = color1.R
+                    pixel_B = color1.B
+                    pixel_G = color1.G
+                    color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
                     If color2 < black_border Then
                         'ここが黒い枠
                         Exit For
@@ -250,10 +250,10 @@ L0:
                 x_max = Int(bitmap1.Width / 3)
                 For i = x_min To x_max
                     color1 = bitmap1.GetPixel(i, jj)
-                    pixel_b = Int(color1.R)
-                    midoriB = Int(color1.B)
-                    midoriG = Int(color1.G)
-                    color2 = Int((pixel_b + midoriG + midoriB) / 3)
+                    pixel_R = color1.R
+                    pixel_B = color1.B
+                    pixel_G = color1.G
+                    color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
                     If color2 < black_border Then
                         'ここが黒い枠
                         Exit For
@@ -281,10 +281,10 @@ L0:
                 x_max = Int(2 * bitmap1.Width / 3)
                 For i = x_min To x_max Step -1
                     color1 = bitmap1.GetPixel(i, jj)
-                    pixel_b = Int(color1.R)
-                    midoriB = Int(color1.B)
-                    midoriG = Int(color1.G)
-                    color2 = Int((pixel_b + midoriG + midoriB) / 3)
+                    pixel_R = color1.R
+                    pixel_B = color1.B
+                    pixel_G = color1.G
+                    color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
                     If color2 < black_border Then
                         Exit For
                     End If
@@ -376,10 +376,10 @@ L1:
         For p_x = x_min2 To x_max2
             For yy = y_min2 To y_max2
                 color1 = bitmap1.GetPixel(p_x, yy)
-                pixel_b = Int(color1.R)
-                midoriB = Int(color1.B)
-                midoriG = Int(color1.G)
-                color2 = Int((pixel_b + midoriG + midoriB) / 3)
+                pixel_R = color1.R
+                pixel_B = color1.B
+                pixel_G = color1.G
+                color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
                 idb(k_k) = color2
                 kuro_hindo2(color2) = kuro_hindo2(color2) + 1
                 k_k = k_k + 1
@@ -409,11 +409,11 @@ L1:
         For p_x = x_min2 To x_max2
             For yy = y_min2 To y_max2
                 color1 = bitmap1.GetPixel(p_x, yy)
-                pixel_b = Int(color1.R)
-                midoriB = Int(color1.B)
-                midoriG = Int(color1.G)
+                pixel_R = color1.R
+                pixel_B = color1.B
+                pixel_G = color1.G
                 k_k = k_k + 1
-                color2 = Int((pixel_b + midoriG + midoriB) / 3)
+                color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
                 kuro_hindo2(color2) = kuro_hindo2(color2) + 1
             Next
         Next
@@ -964,10 +964,10 @@ LL0:
         For p_x = 0 To bitmap1.Width - 1
             For yy = 0 To bitmap1.Height - 1
                 color1 = bitmap1.GetPixel(p_x, yy)
-                pixel_b = Int(color1.R)
-                midoriB = Int(color1.B)
-                midoriG = Int(color1.G)
-                color2 = Int((midoriB + midoriG + midoriB) / 3)
+                pixel_R = color1.R
+                pixel_B = color1.B
+                pixel_G = color1.G
+                color2 = Int((pixel_B + pixel_G + pixel_B) / 3)
                 If color2 < black_border Then
                     bitmap1.SetPixel(p_x, yy, System.Drawing.Color.Red)
                 End If

@@ -302,9 +302,9 @@ Partial Public Class Form1
             For j = y1 To y2
 
                 c = img.GetPixel(i, j)
-                pixel_R = Int(c.R)
-                pixel_B = Int(c.B)
-                pixel_G = Int(c.G)
+                pixel_R = c.R
+                pixel_B = c.B
+                pixel_G = c.G
 
                 px = Int((pixel_R + pixel_G + pixel_B) / 3)
                 If px <= black_border + 10 Then kuro_pixel = kuro_pixel + 1
