@@ -18,25 +18,25 @@ Partial Public Class Form1
         Dim kuro_hindo2(10000)
         Dim kaiten_flg As Boolean
         Dim one_point As Double
-        Dim yo(2000) As String, idb(10000) As Integer
+        Dim row_data(2000) As String, kido_sample(10000) As Integer
         Dim kuroido As Double, white_level As Integer, bg_kuroido As Double
         Dim fnamR As String, jpg_name As String, fmt As String
         Dim render As Graphics
         Dim pixel_G As Integer
         Dim end_flg As Boolean
         Dim mark_str_prv As String, mark_str As String
-        Dim tmpx As Object
+        Dim same_count As Object
         Dim black_goukei As Integer, i As Integer
         Dim wk_str As String
         Dim x_max As Integer
         Dim henkan_flg As Boolean
-        Dim x_min As Integer, jj As Integer, max_jj As Integer, y_max As Integer, y_min As Integer, ii As Integer
-        Dim data_no As Integer, groupe_width_max As Integer, x_sa As Integer, mathi_count As Integer
+        Dim x_min As Integer, jj As Integer, header_groupe As Integer, y_max As Integer, y_min As Integer, ii As Integer
+        Dim data_no As Integer, data_col As Integer, x_sa As Integer, match_count As Integer
         Dim black_hindo As Integer, mojiretu_count As Integer, mark_sheet_no_in As Integer
-        Dim max_color As Object, hosei As Object
+        Dim max_color As Object, prev_groupe As Object
         Dim lp_dr_PixelFormat As System.Drawing.Imaging.PixelFormat
         Dim p_y As Integer, pixel_R As Integer
-        Dim lin1 As New String("."c, 100)
+        Dim dots As New String("."c, 100)
         Dim sei_count As Integer, tokuten_ritu As Double, ev As String, d12 As String
         Dim p_x As Integer, x_min2 As Double, x_max2 As Double, yy As Integer, y_min2 As Double, y_max2 As Double
         Dim mid_y As Integer, first_line_str As String
@@ -88,7 +88,7 @@ Partial Public Class Form1
 
         ' Slots 1 to 100 hold top-edge samples and slots 101 to 200 hold left-edge samples.
         For i = 1 To 200
-            idb(i) = 0
+            kido_sample(i) = 0
         Next
         '上側の縁を読む()
         For i = 1 To 100
@@ -101,7 +101,7 @@ Partial Public Class Form1
             pixel_B = color1.B
             pixel_G = color1.G
             color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
-            idb(i) = color2
+            kido_sample(i) = color2
         Next
         '左側の縁を読む()
         For i = 1 To 100
@@ -112,22 +112,22 @@ Partial Public Class Form1
             pixel_B = color1.B
             pixel_G = color1.G
             color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
-            idb(100 + i) = color2
+            kido_sample(100 + i) = color2
         Next
         'ソートします()
         For i = 1 To 200
             For jj = i + 1 To 200
-                color2 = idb(i)
-                If color2 < idb(jj) Then
-                    idb(i) = idb(jj)
-                    idb(jj) = color2
+                color2 = kido_sample(i)
+                If color2 < kido_sample(jj) Then
+                    kido_sample(i) = kido_sample(jj)
+                    kido_sample(jj) = color2
                 End If
             Next
         Next
 
         color2 = 0
         For i = 1 To 80
-            color2 = color2 + idb(i)
+            color2 = color2 + kido_sample(i)
         Next
         color2 = color2 / 80
 
@@ -380,7 +380,7 @@ L1:
                 pixel_B = color1.B
                 pixel_G = color1.G
                 color2 = Int((pixel_R + pixel_G + pixel_B) / 3)
-                idb(k_k) = color2
+                kido_sample(k_k) = color2
                 kuro_hindo2(color2) = kuro_hindo2(color2) + 1
                 k_k = k_k + 1
             Next
@@ -464,7 +464,7 @@ L3:
         mojiretu_count = 0
         ' The layout file is read only when the sheet number differs from the last sheet loaded.
         ' Otherwise the mark arrays from the previous sheet are reused.
-        If mark_sheet_no <> target_marku_sheet_no Then
+        If mark_sheet_no <> target_mark_sheet_no Then
             ' Twelve sheet numbers share one file. For example, sheet 25 gives Int(24/12)+1 = 3,
             ' so the file is "mark_sheet_data_0003.txt". Sheets 1 to 12 use 0001.
             i = Int((mark_sheet_no - 1) / 12) + 1
@@ -656,8 +656,8 @@ L4:
             count_i = Val(d12)
             i = 0
             jj = 0
-            hosei = 0
-            tmpx = 0
+            prev_groupe = 0
+            same_count = 0
             max_color = 0
             Do
                 If jj = 999 Or EOF(1) Then
@@ -672,12 +672,12 @@ L4:
                 ' groupe_width counts a run of equal consecutive group numbers. For example, 3,3,3
                 ' gives groupe_width(3) = 3. A group that appears only once keeps the 0 set above.
                 ' Groups must be listed contiguously in the file.
-                If jj = hosei Then
-                    tmpx = tmpx + 1
-                    groupe_width(jj) = tmpx + 1
+                If jj = prev_groupe Then
+                    same_count = same_count + 1
+                    groupe_width(jj) = same_count + 1
                 Else
-                    hosei = jj
-                    tmpx = 0
+                    prev_groupe = jj
+                    same_count = 0
                 End If
                 groupe_(i) = Math.Abs(jj)
             Loop Until i >= count_i
@@ -727,7 +727,7 @@ L4:
         vvx(4) = (corner_x(3) - corner_x(4)) / tate_su
         vvy(4) = (corner_y(3) - corner_y(4)) / tate_su
 
-        target_marku_sheet_no = mark_sheet_no
+        target_mark_sheet_no = mark_sheet_no
         If mark_sheet_no = 513 Then
             mark_str_prv = "1 "
         End If
@@ -750,19 +750,19 @@ L4:
         jj = 1
         d12 = ""
         x_sa = 1
-        mathi_count = 0
-        groupe_width_max = 20
+        match_count = 0
+        data_col = 20
         mark_str = mark_str_prv
         d12 = ""
         max_color = 0
-        max_jj = -2
+        header_groupe = -2
         For i = 1 To count_i
             ' A mark outside the yoko_su by tate_su grid adds "(Er)" and jumps to L7, so the rest
             ' of this sheet's marks are not read.
             If mark_x(i) > yoko_su Or mark_y(i) > tate_su Or mark_x(i) < 1 Or mark_y(i) < 1 Then
                 '警告は出さない()
-                groupe_width_max = groupe_width_max + 1
-                yo(groupe_width_max) = "(Er)"
+                data_col = data_col + 1
+                row_data(data_col) = "(Er)"
                 GoTo L7
             End If
             ' Row 0 of the grid, column group+20, holds the answer labels for that group, padded
@@ -790,20 +790,20 @@ L4:
                 mark_str = "ABCDEFGHIJKLMNOPQRSTUVWXYZ1234567890"
             End If
 
-            If groupe_(i) = max_jj Then
+            If groupe_(i) = header_groupe Then
 
             Else
-                max_jj = groupe_(i)
-                mark_str = mark_str & lin1.Substring(0, groupe_width(max_jj))
-                Form3.DataGridView2(z, 0).Value = mark_str.Substring(0, groupe_width(max_jj))
+                header_groupe = groupe_(i)
+                mark_str = mark_str & dots.Substring(0, groupe_width(header_groupe))
+                Form3.DataGridView2(z, 0).Value = mark_str.Substring(0, groupe_width(header_groupe))
             End If
 
             If kuro_wariai(mark_x(i), mark_y(i), True, True) > w_mark Then
-                ' jj is the current group, x_sa is the 1-based choice position and mathi_count is
+                ' jj is the current group, x_sa is the 1-based choice position and match_count is
                 ' the number of marks found so far. Several marks in one group are joined with
                 ' "･".
                 If jj = groupe_(i) Then
-                    If mathi_count = 0 Then
+                    If match_count = 0 Then
                         d12 = LTrim(Str(x_sa))
                         If x_sa > Len(mark_str) Then
                             d12 = "?"
@@ -824,12 +824,12 @@ L5:
                         End If
                     End If
 L6:
-                    mathi_count = mathi_count + 1
+                    match_count = match_count + 1
                     x_sa = x_sa + 1
                 Else
-                    ' On a group change, the previous group's answer goes into the next yo slot,
-                    ' starting at 21. This matches grid column group+20.
-                    groupe_width_max = groupe_width_max + 1
+                    ' On a group change, the previous group's answer goes into the next row_data
+                    ' slot (data_col), starting at 21. This matches grid column group+20.
+                    data_col = data_col + 1
 
                     d12 = RTrim(LTrim(d12))
                     ' With CheckBox6, a blank answer becomes Label26's text. With CheckBox5, two or
@@ -839,12 +839,12 @@ L6:
                     ElseIf CheckBox5.Checked = True And Len(d12) >= 2 Then
                         d12 = Label24.Text
                     End If
-                    yo(groupe_width_max) = d12
+                    row_data(data_col) = d12
                     jj = groupe_(i)
                     ' The first choice of the new group is already marked, so its label is taken
                     ' and the next position is 2.
                     x_sa = 2
-                    mathi_count = 1
+                    match_count = 1
                     d12 = mark_str.Substring(0, 1)
                 End If
 
@@ -852,30 +852,30 @@ L6:
                 If jj = groupe_(i) Then
                     x_sa = x_sa + 1
                 Else
-                    groupe_width_max = groupe_width_max + 1
+                    data_col = data_col + 1
                     d12 = RTrim(LTrim(d12))
                     If CheckBox6.Checked = True And Len(d12) = 0 Then
                         d12 = Label26.Text
                     ElseIf CheckBox5.Checked = True And Len(d12) >= 2 Then
                         d12 = Label24.Text
                     End If
-                    yo(groupe_width_max) = d12
+                    row_data(data_col) = d12
                     jj = groupe_(i)
                     x_sa = 2
-                    mathi_count = 0
+                    match_count = 0
                     d12 = ""
                 End If
             End If
         Next
         '一番最後の処理
-        groupe_width_max = groupe_width_max + 1
+        data_col = data_col + 1
         d12 = RTrim(LTrim(d12))
         If CheckBox6.Checked = True And Len(d12) = 0 Then
             d12 = Label26.Text
         ElseIf CheckBox5.Checked = True And Len(d12) >= 2 Then
             d12 = Label24.Text
         End If
-        yo(groupe_width_max) = d12
+        row_data(data_col) = d12
 L7:
         On Error GoTo 0
         '○ＩＤデータを読み込む()
@@ -883,7 +883,7 @@ L7:
         user_id = ""
         wk_str = Form3.DataGridView2(1, 0).Value
         wk_int = 0
-        ' ID digit i goes into yo(i), using row 0, column i as its ten labels, or "0123456789"
+        ' ID digit i goes into row_data(i), using row 0, column i as its ten labels, or "0123456789"
         ' written back there when empty. Several marks are concatenated, and no mark leaves an
         ' empty string.
         If id_kosu > 0 Then
@@ -908,17 +908,17 @@ L7:
                     d12 = " "
                 End If
                 d12 = RTrim(LTrim(d12))
-                yo(i) = d12
+                row_data(i) = d12
             Next
         End If
         '読み込み終了()
-        If Form3.DataGridView2.ColumnCount < groupe_width_max + 2 Then
-            Form3.DataGridView2.ColumnCount = groupe_width_max + 2
+        If Form3.DataGridView2.ColumnCount < data_col + 2 Then
+            Form3.DataGridView2.ColumnCount = data_col + 2
         End If
         Form3.DataGridView2.CurrentCell = Form3.DataGridView2(0, Form3.DataGridView2.RowCount - 1)
         ' Mono's grid refuses a row with more values than columns.
-        ReDim Preserve yo(Form3.DataGridView2.ColumnCount - 1)
-        Form3.DataGridView2.Rows.Add(yo)
+        ReDim Preserve row_data(Form3.DataGridView2.ColumnCount - 1)
+        Form3.DataGridView2.Rows.Add(row_data)
         FileClose(1)
         set_u_folder()
         ' Columns 1 to 20 are headed "ID n桁目", and columns from 21 on are numbered from 1.

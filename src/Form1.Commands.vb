@@ -21,7 +21,7 @@ Partial Public Class Form1
     Private id_x(25, 10)
     Private id_y(25, 10)
     Private groupe_width(500) As Short
-    Private target_marku_sheet_no As Integer
+    Private target_mark_sheet_no As Integer
     Public dialog3_checkbox_cng = False
     Public ini_flg = True
 
@@ -233,7 +233,7 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        target_marku_sheet_no = 9999
+        target_mark_sheet_no = 9999
 
         ii_start = Form3.DataGridView2.Rows.Count
 
