@@ -362,10 +362,10 @@ L1:
 
         ' Samples the middle of the cell just above and to the right of corner 2: 0.3 to 0.7 of a
         ' cell of W/74 by H/34. For example, W = 7400 gives x from corner+30 to corner+70.
-        x_max2 = 0.7 * bitmap1.Width / 74 + corner_x(2)
-        x_min2 = 0.3 * bitmap1.Width / 74 + corner_x(2)
-        y_max2 = corner_y(2) - 0.3 * bitmap1.Height / 34
-        y_min2 = corner_y(2) - 0.7 * bitmap1.Height / 34
+        x_max2 = 0.7 * bitmap1.Width / yoko_su_0 + corner_x(2)
+        x_min2 = 0.3 * bitmap1.Width / yoko_su_0 + corner_x(2)
+        y_max2 = corner_y(2) - 0.3 * bitmap1.Height / tate_su_0
+        y_min2 = corner_y(2) - 0.7 * bitmap1.Height / tate_su_0
         color2 = 0
         ' From here on, errors are not caught by L10 and propagate to the caller.
         On Error GoTo 0
@@ -396,10 +396,10 @@ L1:
         Next
         kuroido = color2 / k_k
 
-        x_max2 = 1.5 * bitmap1.Width / 74 + corner_x(2)
-        x_min2 = 1.1 * bitmap1.Width / 74 + corner_x(2)
-        y_max2 = corner_y(2) - 0.2 * bitmap1.Height / 34
-        y_min2 = corner_y(2) - 0.6 * bitmap1.Height / 34
+        x_max2 = 1.5 * bitmap1.Width / yoko_su_0 + corner_x(2)
+        x_min2 = 1.1 * bitmap1.Width / yoko_su_0 + corner_x(2)
+        y_max2 = corner_y(2) - 0.2 * bitmap1.Height / tate_su_0
+        y_min2 = corner_y(2) - 0.6 * bitmap1.Height / tate_su_0
         color2 = 0
         k_k = 0
         color2 = 0
@@ -579,8 +579,8 @@ L4:
             End If
             ' Sheets below 512, except 293, use a fixed 74 by 34 grid.
             If mark_sheet_no <> 293 And mark_sheet_no < 512 Then
-                yoko_su = 74
-                tate_su = 34
+                yoko_su = yoko_su_0
+                tate_su = tate_su_0
             Else
                 If mark_sheet_no = 515 Or mark_sheet_no = 516 Or mark_sheet_no = 517 Then
                     mark_str_prv = "1234567890ABCDEFGH"

@@ -526,8 +526,8 @@ errorhandler3:
 
         FileClose()
 
-        yoko_su = 74
-        tate_su = 34
+        yoko_su = yoko_su_0
+        tate_su = tate_su_0
         For k = 1 To 2000
             mark_x(k) = 0
             mark_y(k) = 0
