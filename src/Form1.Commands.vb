@@ -27,8 +27,8 @@ Partial Public Class Form1
 
 
     Private smp_border As Integer
-    Private opeNdialog_filenam As String
-    Private opeNdialog_path As String
+    Private opendialog_filename As String
+    Private opendialog_filter As String
     Private doonce As Boolean
 
     Private w_folder As String
@@ -132,10 +132,10 @@ Partial Public Class Form1
 
         OpenFileDialog1.Filter = "画像ﾌｧｲﾙ(*.bmp,*.jpg,*.png,*.gif,*.tif)|*.bmp;*.jpg;*.png;*.gif;*.tif|jpegﾌｧｲﾙ(*.jpg)|*.jpg|pngﾌｧｲﾙ(*.png)|*.png|gifﾌｧｲﾙ(*.gif)|*.gif|tifﾌｧｲﾙ(*.tif)|*.tif"
 
-        opeNdialog_filenam = ""
+        opendialog_filename = ""
 
         ' The filter string is kept here so that it can be put back after a read.
-        opeNdialog_path = OpenFileDialog1.Filter
+        opendialog_filter = OpenFileDialog1.Filter
 
         ini_()
 
@@ -201,10 +201,10 @@ Partial Public Class Form1
         Dim ii As Integer
         Dim kk As Integer
         Dim current_file_name As String
-        Dim kyouyuu(1) As String
+        Dim empty_row(1) As String
 
         Dim frame As Integer
-        Dim WriteSensitivity As System.Drawing.Graphics = PictureBox1.CreateGraphics()
+        Dim pic_graphics As System.Drawing.Graphics = PictureBox1.CreateGraphics()
         Dim rvalue As Windows.Forms.DialogResult
 
 
@@ -216,20 +216,20 @@ Partial Public Class Form1
         End If
 
 
-        kyouyuu(0) = ""
-        kyouyuu(1) = ""
+        empty_row(0) = ""
+        empty_row(1) = ""
         Dim ii_start As Integer
         Dim ii_end As Integer
 
         Dim l_local_folder As String
 
-        Dim tiff_kai_suu As Integer
+        Dim file_count As Integer
 
         kk = 1
 
         rvalue = OpenFileDialog1.ShowDialog()
         If rvalue = System.Windows.Forms.DialogResult.Cancel Then
-            WriteSensitivity.Dispose()
+            pic_graphics.Dispose()
             Exit Sub
         End If
 
@@ -241,15 +241,15 @@ Partial Public Class Form1
         ' result goes into row ii - 1.
         ii = ii_start - 1
 
-        tiff_kai_suu = OpenFileDialog1.FileNames.Length
+        file_count = OpenFileDialog1.FileNames.Length
 
         ' The trial limit trims the selection rather than refusing it. For example, 5 rows plus 10
         ' files gives 15 > 12, so only 12 - 5 = 7 files are read. Because of the check above,
         ' RowCount is at most 11 here, so at least one file remains.
-        If (siyou Or sp_siyou) And tiff_kai_suu + Form3.DataGridView2.RowCount > 12 Then
+        If (siyou Or sp_siyou) And file_count + Form3.DataGridView2.RowCount > 12 Then
 
             MsgBox("試用版につき、10枚までの読み取りを行います。")
-            tiff_kai_suu = 12 - Form3.DataGridView2.RowCount
+            file_count = 12 - Form3.DataGridView2.RowCount
         End If
 
         Panel1.Visible = True
@@ -259,7 +259,7 @@ Partial Public Class Form1
 
 
 
-        For ii_end = 1 To tiff_kai_suu
+        For ii_end = 1 To file_count
 
             current_file_name = OpenFileDialog1.FileNames(ii_end - 1)
 
@@ -271,13 +271,13 @@ Partial Public Class Form1
 
             ' Any error while checking or deleting the numbered test file moves on to the next
             ' number and retries. On Error GoTo 0 then lets later errors surface normally.
-            On Error GoTo geboku
+            On Error GoTo next_test_no
 retry_kill:
             If Dir(program_data_folder & "\test" & RTrim(LTrim(Str(kk))) & ".jpg") = "test" & RTrim(LTrim(Str(kk))) & ".jpg" Then
                 Kill(program_data_folder & "\test" & RTrim(LTrim(Str(kk))) & ".jpg")
             End If
             GoTo kill_end
-geboku:
+next_test_no:
             kk = kk + 1
             Resume retry_kill
 kill_end:
@@ -312,7 +312,7 @@ kill_end:
                     ' SelectActiveFrame changes img in place. pctSource shows the same object, now
                     ' on the selected frame.
                     img.SelectActiveFrame(fd, frame)
-                    WriteSensitivity.DrawImage(img, 0, 0, img.Width, img.Height)
+                    pic_graphics.DrawImage(img, 0, 0, img.Width, img.Height)
                     pctSource.Image = img
 
 
@@ -339,7 +339,7 @@ kill_end:
 
                     ' A row is added only for a failed frame. On success, row ii - 1 must already
                     ' exist before the file name is written into it.
-                    Form3.DataGridView2.Rows.Add(kyouyuu)
+                    Form3.DataGridView2.Rows.Add(empty_row)
                     ii = ii + 1
                     Form3.DataGridView2.Item(0, ii - 1).Value = current_file_name
                     Form3.DataGridView2.Item(1, ii - 1).Value = "(ｴﾗｰ)"
@@ -368,10 +368,10 @@ kill_end:
 
         Form3.DataGridView2.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
-        OpenFileDialog1.FileName = opeNdialog_filenam
-        ' opeNdialog_path holds the image filter saved at load. It undoes any filter change made
+        OpenFileDialog1.FileName = opendialog_filename
+        ' opendialog_filter holds the image filter saved at load. It undoes any filter change made
         ' by the package menu items.
-        OpenFileDialog1.Filter = opeNdialog_path
+        OpenFileDialog1.Filter = opendialog_filter
 
         MsgBox("全てのファイルの読取が終了しました。")
 
@@ -383,7 +383,7 @@ kill_end:
         読取データ保存WToolStripMenuItem.Enabled = True
         Form2.Visible = False
         Form2.pctSource.Image = Nothing
-        WriteSensitivity.Dispose()
+        pic_graphics.Dispose()
 
     End Sub
 
@@ -395,15 +395,15 @@ kill_end:
 
     Private Sub 新規プロジェクトNToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 新規プロジェクトNToolStripMenuItem.Click
         ' 新規プロジェクト
-        Dim nnn As String
+        Dim msg As String
         Dim rvalue As Windows.Forms.DialogResult
 
-        nnn = "既に読み取ったデータを消去します。" & vbCrLf &
+        msg = "既に読み取ったデータを消去します。" & vbCrLf &
              "データを保存してから新規作成しますか？" & vbCrLf & vbCrLf &
              "(「はい」=保存する,「いいえ」=保存しない,「キャンセル」=なにもしない)"
 
         If cng_flg Then
-            rvalue = MessageBox.Show(nnn, _
+            rvalue = MessageBox.Show(msg, _
                                  "変更が未保存です", _
                                  MessageBoxButtons.YesNoCancel, _
                                  MessageBoxIcon.Question)
@@ -465,19 +465,14 @@ kill_end:
 
         Dim filenam As String
 
-        Dim dalog_title As String
-
-
         Dim save_filen As String
 
-        Dim filter_son As String
+        Dim save_filter As String
 
-
-        dalog_title = OpenFileDialog1.Title
 
         save_filen = OpenFileDialog1.FileName
 
-        filter_son = OpenFileDialog1.Filter
+        save_filter = OpenFileDialog1.Filter
 
         OpenFileDialog1.FileName = _
                     "*.addm"
@@ -495,7 +490,7 @@ kill_end:
         If rvalue = System.Windows.Forms.DialogResult.Cancel Then
             OpenFileDialog1.FileName = save_filen
 
-            OpenFileDialog1.Filter = filter_son
+            OpenFileDialog1.Filter = save_filter
             Exit Sub
         End If
 
@@ -512,7 +507,7 @@ kill_end:
             w_folder = FolderBrowserDialog1.SelectedPath
 
 
-            inport_(filenam)
+            import_(filenam)
 
 
         End If
@@ -520,15 +515,15 @@ kill_end:
     End Sub
 
 
-    Private Sub inport_(ByVal filenam As String)
+    Private Sub import_(ByVal filenam As String)
 
 
         Me.Cursor = Cursors.WaitCursor
 
 
-        Dim txt_folder As String
-        Dim excel_folder As String
-        Dim docNo As Integer
+        Dim txt_file As String
+        Dim excel_file As String
+        Dim reply As MsgBoxResult
 
         Dim b() As Byte
         Dim d() As Byte
@@ -536,29 +531,26 @@ kill_end:
         Dim brIn As BinaryReader
         Dim bwOut As BinaryWriter
 
-        Dim namida As String
+        Dim tmp_text_file As String
 
         Dim o As Long
 
         Dim i As Long
         Dim fs1 As FileStream ' ファイルストリーム
         Dim fs2 As FileStream ' ファイルストリーム
-        Dim flodr_name As String
         Dim moji_retu As String
 
-        Dim file_lecng As Long
+        Dim file_length As Long
 
 
-        txt_folder = ""
+        txt_file = ""
 
-        excel_folder = ""
-        flodr_name = filenam
+        excel_file = ""
 
         If w_folder = "" Then
-            docNo = MsgBox("書き出し先フォルダーが指定されていません。続けるならOK", MsgBoxStyle.OkCancel)
+            reply = MsgBox("書き出し先フォルダーが指定されていません。続けるならOK", MsgBoxStyle.OkCancel)
 
-            ' 2 is the Cancel result of an OkCancel message box.
-            If docNo = 2 Then
+            If reply = MsgBoxResult.Cancel Then
                 Exit Sub
 
             End If
@@ -570,7 +562,7 @@ kill_end:
             w_folder = w_folder & "\"
         End If
 
-        If flodr_name = "" Then
+        If filenam = "" Then
             MsgBox("ファイル名が確定していません")
 
             Me.Cursor = Cursors.Default
@@ -578,18 +570,18 @@ kill_end:
 
         End If
 
-        namida = program_data_folder & "\tmp98765452.txt"
+        tmp_text_file = program_data_folder & "\tmp98765452.txt"
         ' The package's first 100000 bytes are copied to a temporary file and read as text. The
         ' bytes after that are written out as the workbook, so the package must be longer than
         ' 100000 bytes.
-        fs1 = New FileStream(flodr_name, FileMode.Open)
-        fs2 = New FileStream(namida, FileMode.Create)
+        fs1 = New FileStream(filenam, FileMode.Open)
+        fs2 = New FileStream(tmp_text_file, FileMode.Create)
         ReDim b(fs1.Length - 1)
         ReDim d(fs1.Length - 100001)
         moji_retu = ""
 
 
-        file_lecng = fs1.Length
+        file_length = fs1.Length
 
 
         brIn = New BinaryReader(fs1)
@@ -608,11 +600,11 @@ kill_end:
         bwOut.Close()
         fs2.Close()
 
-        FileOpen(1, namida, OpenMode.Input)
+        FileOpen(1, tmp_text_file, OpenMode.Input)
         On Error GoTo gg
         ' The first two fields of the text part are the relative names of the text file and of the
         ' workbook. A read failure on either means the file is not a valid package.
-        Input(1, txt_folder)
+        Input(1, txt_file)
         GoTo h
 gg:
         MsgBox("ファイルが破損しているか、誤ったファイルです")
@@ -624,7 +616,7 @@ gg:
 h:
 
         On Error GoTo gg2
-        Input(1, excel_folder)
+        Input(1, excel_file)
         On Error GoTo 0
         GoTo hh2
 gg2:
@@ -637,7 +629,7 @@ gg2:
 
 hh2:
 
-        ' The same normalization lets txt_folder be appended and checked against this folder.
+        ' The same normalization lets txt_file be appended and checked against this folder.
         If program_data_folder.Substring(Len(program_data_folder) - 1, 1) <> "\" Then
             program_data_folder = program_data_folder & "\"
         End If
@@ -645,8 +637,8 @@ hh2:
         ' Both names come from inside the package. The paths are rejected unless they stay under
         ' their base folder. For example, base C:\data\ with "..\x.txt" resolves to C:\x.txt and
         ' is refused.
-        If Not is_under_folder(program_data_folder, program_data_folder & txt_folder) OrElse _
-           Not is_under_folder(w_folder, w_folder & excel_folder) Then
+        If Not is_under_folder(program_data_folder, program_data_folder & txt_file) OrElse _
+           Not is_under_folder(w_folder, w_folder & excel_file) Then
             MsgBox("ファイルが破損しているか、誤ったファイルです")
             FileClose()
             brIn.Close()
@@ -654,8 +646,8 @@ hh2:
             Exit Sub
         End If
 
-        txt_folder = program_data_folder & txt_folder
-        FileOpen(2, txt_folder, OpenMode.Output)
+        txt_file = program_data_folder & txt_file
+        FileOpen(2, txt_file, OpenMode.Output)
 
         ' Lines are copied until the literal marker "end_of_file" or the real end of the temporary
         ' file, whichever comes first.
@@ -683,14 +675,14 @@ hh2:
         ' The workbook part starts at byte offset 100000 of the package.
         o = 100001
 
-        For i = o To file_lecng
+        For i = o To file_length
             d(i - o) = b(i - 1)
 
         Next
 
 
-        excel_folder = w_folder & excel_folder
-        fs2 = New FileStream(excel_folder, FileMode.Create)
+        excel_file = w_folder & excel_file
+        fs2 = New FileStream(excel_file, FileMode.Create)
         bwOut = New BinaryWriter(fs2)
         bwOut.Write(d, 0, d.Length)
 
@@ -705,11 +697,11 @@ hh2:
 
         ' The temporary text copy is deleted only on success; the error exits above leave it in
         ' place.
-        Kill(namida)
+        Kill(tmp_text_file)
 
         Me.Cursor = Cursors.Default
 
-        MsgBox(txt_folder & "  " & excel_folder & "  " & "新しいマークシートの登録が終了しました。")
+        MsgBox(txt_file & "  " & excel_file & "  " & "新しいマークシートの登録が終了しました。")
     End Sub
 
     Private Function is_under_folder(ByVal base_folder As String, ByVal target As String) As Boolean
@@ -741,18 +733,15 @@ hh2:
 
         Dim filenam As String
 
-        Dim dalog_title As String
 
         Dim save_filen As String
 
-        Dim filter_son As String
+        Dim save_filter As String
 
-
-        dalog_title = OpenFileDialog1.Title
 
         save_filen = OpenFileDialog1.FileName
 
-        filter_son = OpenFileDialog1.Filter
+        save_filter = OpenFileDialog1.Filter
 
         OpenFileDialog1.FileName = _
                     "*.addm"
@@ -781,7 +770,7 @@ hh2:
                 w_folder = FolderBrowserDialog1.SelectedPath
 
 
-                inport_(filenam)
+                import_(filenam)
 
 
             End If
@@ -789,7 +778,7 @@ hh2:
 
         OpenFileDialog1.FileName = save_filen
 
-        OpenFileDialog1.Filter = filter_son
+        OpenFileDialog1.Filter = save_filter
 
     End Sub
 
