@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Public Class Dialog5
 
     Private Const HWND_NOTOPMOST As Short = -2

@@ -1,15 +1,13 @@
 Imports System.Math
-Imports System.Runtime.InteropServices
-Imports System.Security.Permissions
-Imports Microsoft.Win32.SafeHandles
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Handles are passed as 32-bit Integer. Callers use -1 (HWND_TOPMOST), -2 (HWND_NOTOPMOST),
-    ''' and flags 1 (SWP_NOSIZE), 2 (SWP_NOMOVE) and 64 (SWP_SHOWWINDOW).
-    ''' </summary>
+    Private Const HWND_NOTOPMOST As Short = -2
+    Private Const HWND_TOPMOST As Short = -1
+    Private Const SWP_NOSIZE As Short = &H1S
+    Private Const SWP_NOMOVE As Short = &H2S
+    Private Const SWP_SHOWWINDOW As Short = &H40S
     Private Declare Function SetWindowPos Lib "user32" (ByVal hWnd As Integer, _
      ByVal hWndInsertAfter As Integer, _
        ByVal X As Integer, _
@@ -227,10 +225,10 @@ Form4_not_loaded:
 
         Dim res As DialogResult
 
-        ' Flag 1 keeps the size but not the position, so the dialog is made topmost and moved to
-        ' (0,0).
-        SetWindowPos(Dialog4.Handle.ToInt32, -1, 0, 0, 0, 0, 1)
-        SetWindowPos(Me.Handle.ToInt32, -2, 0, 0, 0, 0, 1 Or 2 Or 64)
+        ' SWP_NOSIZE alone keeps the size but not the position, so the dialog is made topmost and
+        ' moved to (0,0).
+        SetWindowPos(Dialog4.Handle.ToInt32, HWND_TOPMOST, 0, 0, 0, 0, SWP_NOSIZE)
+        SetWindowPos(Me.Handle.ToInt32, HWND_NOTOPMOST, 0, 0, 0, 0, SWP_NOSIZE Or SWP_NOMOVE Or SWP_SHOWWINDOW)
 
         ' The texts are copied back only on OK, so Cancel leaves the labels unchanged.
         Dialog4.TextBox1.Text = Label24.Text
@@ -511,9 +509,9 @@ Form4_not_loaded:
 
     Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         Call form3_show()
-        ' Flag 1 moves both windows to (0,0). Dialog5's position is then set explicitly.
-        SetWindowPos(Form3.Handle.ToInt32, -2, 0, 0, 0, 0, 1)
-        SetWindowPos(Dialog5.Handle.ToInt32, -1, 0, 0, 0, 0, 1)
+        ' Without SWP_NOMOVE both windows move to (0,0). Dialog5's position is then set explicitly.
+        SetWindowPos(Form3.Handle.ToInt32, HWND_NOTOPMOST, 0, 0, 0, 0, SWP_NOSIZE)
+        SetWindowPos(Dialog5.Handle.ToInt32, HWND_TOPMOST, 0, 0, 0, 0, SWP_NOSIZE)
         Dialog5.Top = 60
         Dialog5.Left = 175
 
