@@ -145,15 +145,15 @@ Form4_not_loaded:
     End Sub
 
     Private Sub TextBox7_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox7.LostFocus
-        Dim t_hos As Integer
+        Dim threshold As Integer
         txt7_scope = False
 
         ' Val reads the leading digits and gives 0 for text with none, so empty input fails the
         ' range check.
-        t_hos = Val(TextBox7.Text)
+        threshold = Val(TextBox7.Text)
         ' Both ends count as valid. An out-of-range value only raises a warning; the text stays as
         ' typed.
-        If t_hos < 10 Or t_hos > 90 Then
+        If threshold < 10 Or threshold > 90 Then
             MsgBox("読み取りパラメーター（しきい値）が規定範囲にありません。修正して下さい。")
             ' The button caption doubles as the panel's shown or hidden state, so both must change
             ' together.
@@ -247,32 +247,32 @@ Form4_not_loaded:
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
-        Dim wk_hos As String
+        Dim new_mark_char As String
         Dim wk_len As Integer
 
         ' Val gives 0 for an empty or non-numeric TextBox9.
         wk_len = Val(TextBox9.Text)
-        wk_hos = mark_char
+        new_mark_char = mark_char
         'ComboBox1とTextBox8は二者択一
         If ComboBox1.SelectedIndex = -1 Then
-            wk_hos = TextBox8.Text
+            new_mark_char = TextBox8.Text
         Else
-            wk_hos = ComboBox1.SelectedItem
+            new_mark_char = ComboBox1.SelectedItem
         End If
 
 
         ' Text of 0 characters or more than 50 is rejected and nothing is changed.
-        If Len(wk_hos) < 1 Or Len(wk_hos) > 50 Then
-            MsgBox(wk_hos & "  文字列が長すぎます")
+        If Len(new_mark_char) < 1 Or Len(new_mark_char) > 50 Then
+            MsgBox(new_mark_char & "  文字列が長すぎます")
             Exit Sub
         End If
-        mark_char = wk_hos
+        mark_char = new_mark_char
         ' The stored length is the value entered in TextBox9. That box is then reset to the actual
         ' length, so "ABC" shows 3 there even if 5 was stored.
         mark_char_len = wk_len
-        Label32.Text = wk_hos
+        Label32.Text = new_mark_char
         Label33.Text = wk_len
-        TextBox9.Text = Len(wk_hos).ToString
+        TextBox9.Text = Len(new_mark_char).ToString
         dialog3_checkbox_cng = True
         chk_box_cng()
 

@@ -425,7 +425,7 @@ errorhandler3:
         End If
 
 
-        Dim rmark_char_len As Integer
+        Dim flg_index As Integer
         Dim flg_dat(1) As Boolean
 
 
@@ -448,28 +448,28 @@ errorhandler3:
             If s9 = "" Then
                 s9 = "0"
             End If
-            rmark_char_len = Val(s9)
+            flg_index = Val(s9)
             Select Case k
                 Case 1
-                    Dialog3.CheckBox1.Checked = flg_dat(rmark_char_len)
+                    Dialog3.CheckBox1.Checked = flg_dat(flg_index)
                 Case 2
-                    Dialog3.CheckBox2.Checked = flg_dat(rmark_char_len)
+                    Dialog3.CheckBox2.Checked = flg_dat(flg_index)
                 Case 3
-                    Dialog3.CheckBox3.Checked = flg_dat(rmark_char_len)
+                    Dialog3.CheckBox3.Checked = flg_dat(flg_index)
                 Case 4
-                    Dialog3.CheckBox4.Checked = flg_dat(rmark_char_len)
+                    Dialog3.CheckBox4.Checked = flg_dat(flg_index)
                 Case 5
-                    CheckBox1.Checked = flg_dat(rmark_char_len)
+                    CheckBox1.Checked = flg_dat(flg_index)
                 Case 6
-                    CheckBox2.Checked = flg_dat(rmark_char_len)
+                    CheckBox2.Checked = flg_dat(flg_index)
                 Case 7
-                    CheckBox3.Checked = flg_dat(rmark_char_len)
+                    CheckBox3.Checked = flg_dat(flg_index)
                 Case 8
-                    CheckBox4.Checked = flg_dat(rmark_char_len)
+                    CheckBox4.Checked = flg_dat(flg_index)
                 Case 9
-                    CheckBox5.Checked = flg_dat(rmark_char_len)
+                    CheckBox5.Checked = flg_dat(flg_index)
                 Case 10
-                    CheckBox6.Checked = flg_dat(rmark_char_len)
+                    CheckBox6.Checked = flg_dat(flg_index)
                 Case 11
                     Label24.Text = s9
                     CheckBox5.Text = "複数マーク：" + "「" + s9 + "」" + "と表記"

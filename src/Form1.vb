@@ -185,7 +185,7 @@ Partial Public Class Form1
     ''' of the grid, using that corner's column step (uux, uuy) and row step (vvx, vvy). Reads
     ''' tate_su and yoko_su, so callers must set them first.
     ''' </summary>
-    Private Function kuro_wariai(ByVal target_i As Double, ByVal target_j As Double, ByVal mark_flg As Boolean, ByVal mark_flg_2 As Boolean) As Integer
+    Private Function kuro_wariai(ByVal target_i As Double, ByVal target_j As Double, ByVal mark_flg As Boolean, ByVal show_mark As Boolean) As Integer
         mark_flg = True
 
         Dim xx As Integer
@@ -327,9 +327,9 @@ ERROR_RETURN:
 
             '印を表示する
             mark_param = Val(TextBox5.Text)
-            ' Only draws when mark_flg_2 is set and the cell is strictly above the threshold. The
+            ' Only draws when show_mark is set and the cell is strictly above the threshold. The
             ' red frame sits 2 to 3 px outside the counted box.
-            If kuro_pixel_int > mark_param And mark_flg_2 Then
+            If kuro_pixel_int > mark_param And show_mark Then
 
 
                 For px = x1 - 3 To x2 + 3
