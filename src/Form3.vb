@@ -1,4 +1,3 @@
-Imports System.Windows.Forms.DataGridView
 Public Class Form3
     Public close_flg As Boolean
     Private save_flg As Boolean
@@ -132,7 +131,7 @@ ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        selct_cancel()
+        select_cancel()
 
     End Sub
 
@@ -148,13 +147,13 @@ ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim str_data As String = ""
-        Dim ii, row_count, Columns_count, i, j, cell_count, min_row, max_row, min_col, max_col As Integer
+        Dim ii, row_idx, col_idx, i, j, cell_count, min_row, max_row, min_col, max_col As Integer
 
         cell_count = DataGridView2.GetCellCount(DataGridViewElementStates.Selected)
         If cell_count > 0 Then
             min_row = 100000
             max_row = 0
-            min_col = 1 * 1000000
+            min_col = 1000000
             max_col = 0
             If DataGridView2.AreAllCellsSelected(True) = True Then
                 min_row = 0
@@ -166,13 +165,13 @@ ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
                 ' 選択されたテキストボックスの取得
                 For ii = 0 To cell_count - 1
 
-                    row_count = DataGridView2.SelectedCells(ii).RowIndex
-                    If min_row > row_count Then min_row = row_count
-                    If max_row < row_count Then max_row = row_count
+                    row_idx = DataGridView2.SelectedCells(ii).RowIndex
+                    If min_row > row_idx Then min_row = row_idx
+                    If max_row < row_idx Then max_row = row_idx
 
-                    Columns_count = DataGridView2.SelectedCells(ii).ColumnIndex
-                    If min_col > Columns_count Then min_col = Columns_count
-                    If max_col < Columns_count Then max_col = Columns_count
+                    col_idx = DataGridView2.SelectedCells(ii).ColumnIndex
+                    If min_col > col_idx Then min_col = col_idx
+                    If max_col < col_idx Then max_col = col_idx
 
                 Next ii
             End If
@@ -182,7 +181,7 @@ ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
             ' that are not selected. Cells are separated by tabs and rows end with CRLF.
             For i = min_row To max_row
                 For j = min_col To max_col
-                    str_data = str_data + DataGridView2.Item(j, i).Value + Chr(9)
+                    str_data = str_data + DataGridView2.Item(j, i).Value + vbTab
                 Next
                 str_data = str_data + vbCrLf
             Next
@@ -213,11 +212,10 @@ Line1:
 
         ' 選択された出力するCSVファイル名を取得
         Dim WriteFileName As String = Me.SaveFileDialog1.FileName
-        Dim i, j, mm1, mm2 As Integer
+        Dim i, j, record_no As Integer
         Dim str1 As String
         FileClose(1)
-        mm1 = 0
-        mm2 = 0
+        record_no = 0
         On Error GoTo LineErr
 
         FileOpen(1, WriteFileName, OpenMode.Output)
@@ -258,14 +256,14 @@ Line3:
             PrintLine(1, "")
         End If
         '========================================================================
-        mm2 = 0
+        record_no = 0
         ' Row 0 holds the mark strings, so data starts at row 1. Record numbers count from 1.
         ' Every field, including the last one, is followed by a comma.
         For j = 1 To DataGridView2.RowCount - 1
             If Dialog3.CheckBox3.Checked = True Then
-                mm2 = mm2 + 1
+                record_no = record_no + 1
                 ' Str puts a leading space before a positive number, so the result is trimmed.
-                str1 = RTrim(LTrim(Str(mm2)))
+                str1 = RTrim(LTrim(Str(record_no)))
                 Print(1, str1 + ",")
             End If
             If Dialog3.CheckBox4.Checked = True Then
@@ -302,16 +300,16 @@ line4:
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
-        Dim ret As New DialogResult()
+        Dim ret As DialogResult
         Dim kk1, kk2, ii, jj As Integer
-        Dim str_kk1, str_kk2, str_kk3 As String
+        Dim new_header, old_header As String
         Dim cmbo_str As String
 
         ' save_flg becomes True only after a save from this form, and Load resets it. Until then
         ' the change asks for confirmation first.
         If save_flg = False Then
-            ret = MsgBox("この作業を続行すると表示されているデータが変更され、元に戻らなくなります。" + Chr(13) + Chr(10) _
-                                             + "未保存の場合この作業をキャンセルして再度実行することをお勧めします。続行しますか？" + Chr(13) + Chr(10) + Chr(13) + Chr(10) _
+            ret = MsgBox("この作業を続行すると表示されているデータが変更され、元に戻らなくなります。" + vbCrLf _
+                                             + "未保存の場合この作業をキャンセルして再度実行することをお勧めします。続行しますか？" + vbCrLf + vbCrLf _
                                              + "※続行する場合は［はい］,続行せずキャンセルする場合は[キャンセル]をクリックしてください。", _
                                              MsgBoxStyle.OkCancel, Nothing)
             If ret = Windows.Forms.DialogResult.Cancel Then
@@ -340,48 +338,47 @@ line4:
 line2:
         For ii = 1 To DataGridView2.ColumnCount - 2
             If DataGridView2(ii, 0).Selected = True Then
-                str_kk3 = DataGridView2(ii, 0).Value
+                old_header = DataGridView2(ii, 0).Value
                 ' The new mark string is padded with underscores and cut to the old header's
                 ' length, so positions still line up. With old "12345" and new "ABC", the header
                 ' becomes "ABC__".
-                str_kk2 = cmbo_str.PadRight(Len(str_kk3), "_"c)
-                str_kk2 = str_kk2.Substring(0, Len(str_kk3))
-                DataGridView2(ii, 0).Value = str_kk2
+                new_header = cmbo_str.PadRight(Len(old_header), "_"c)
+                new_header = new_header.Substring(0, Len(old_header))
+                DataGridView2(ii, 0).Value = new_header
 
                 For jj = 1 To DataGridView2.RowCount - 1
-                    str_kk1 = ""
                     Dim input_str As String = DataGridView2(ii, jj).Value
                     kk1 = Len(input_str)
                     If kk1 >= 1 Then
 
-                        Dim nameArray() As String = Split(input_str, "･")
+                        Dim marks() As String = Split(input_str, "･")
 
-                        Dim Str As String = ""
+                        Dim new_cell As String = ""
 
-                        For kk2 = 0 To nameArray.Length - 1
+                        For kk2 = 0 To marks.Length - 1
                             Dim nn As String
-                            nn = nameArray(kk2)
+                            nn = marks(kk2)
                             nn = RTrim(LTrim(nn))
                             ' A "(D)" or "(B)" piece, or an empty piece, leaves the whole cell
                             ' text unchanged, even if earlier pieces already matched.
                             If nn = "(D)" Or nn = "(B)" Or Len(nn) = 0 Then
-                                Str = input_str
+                                new_cell = input_str
                                 GoTo line1_saki
                             End If
-                            If str_kk3.Contains(nn) Then
+                            If old_header.Contains(nn) Then
                                 ' The mark is looked up by position in the old header string, and
                                 ' the character at the same position in the new string replaces
                                 ' it. With old "12345" and new "ABCDE", a cell holding "2･4"
                                 ' becomes "B･D".
-                                Str = Str + str_kk2.Substring(str_kk3.IndexOf(nn), 1) + "･"
+                                new_cell = new_cell + new_header.Substring(old_header.IndexOf(nn), 1) + "･"
                             End If
                         Next
                         '末尾の”･”は削除
-                        If Len(Str) > 0 Then
-                            If Str.Substring(Len(Str) - 1, 1) = "･" Then Str = Str.Substring(0, Len(Str) - 1)
+                        If Len(new_cell) > 0 Then
+                            If new_cell.Substring(Len(new_cell) - 1, 1) = "･" Then new_cell = new_cell.Substring(0, Len(new_cell) - 1)
                         End If
 line1_saki:
-                        DataGridView2(ii, jj).Value = Str
+                        DataGridView2(ii, jj).Value = new_cell
 
                     End If
                 Next jj
@@ -390,7 +387,7 @@ line1_saki:
             End If
             DataGridView2.Refresh()
         Next ii
-        selct_cancel()
+        select_cancel()
         Panel2.Hide()
 line1:
         ComboBox1.SelectedIndex = -1
@@ -398,7 +395,7 @@ line1:
         TextBox1.Text = ""
     End Sub
 
-    Private Sub selct_cancel()
+    Private Sub select_cancel()
         Dim ii As Integer
         For ii = 1 To DataGridView2.ColumnCount - 3
             DataGridView2(ii, 0).Selected = False
