@@ -51,9 +51,8 @@ Public Class Dialog5
     Private Sub read_mojiretu()
         Dim result As DialogResult
         Dim buffer As String
-        Dim ret As String
-        Dim retu_haba As Integer
-        Dim t_min As Integer
+        Dim fnam As String
+        Dim col As Integer
         Dim i As Integer
         Dim stg(500) As String
 
@@ -64,15 +63,14 @@ Public Class Dialog5
         result = OpenFileDialog1.ShowDialog()
 
         If result = Windows.Forms.DialogResult.Cancel Then Exit Sub
-        ret = OpenFileDialog1.FileName
+        fnam = OpenFileDialog1.FileName
 
         buffer = ""
-        If System.IO.File.Exists(ret) Then
-            retu_haba = Form3.DataGridView2.ColumnCount
+        If System.IO.File.Exists(fnam) Then
             ListBox1.Items.Clear()
-            FileOpen(1, ret, OpenMode.Input)
+            FileOpen(1, fnam, OpenMode.Input)
             Do While Not (EOF(1))
-                ' One label per line, as save_hyoujimoi writes them.
+                ' One label per line, as save_hyoujimoji writes them.
                 buffer = LineInput(1)
                 ListBox1.Items.Add(buffer)
             Loop
@@ -93,8 +91,8 @@ nomal_end:
         If Form3.DataGridView2.ColumnCount < ListBox1.Items.Count() Then
             Form3.DataGridView2.ColumnCount = ListBox1.Items.Count()
         End If
-        For t_min = 0 To ListBox1.Items.Count - 1
-            Form3.DataGridView2.Item(t_min, 0).Value = ListBox1.Items(t_min)
+        For col = 0 To ListBox1.Items.Count - 1
+            Form3.DataGridView2.Item(col, 0).Value = ListBox1.Items(col)
         Next
 
         ListBox1.Items.Clear()
@@ -117,7 +115,7 @@ error_end:
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-        save_hyoujimoi()
+        save_hyoujimoji()
     End Sub
 
     Private Sub Dialog5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -130,10 +128,10 @@ error_end:
     End Sub
 
     '保存
-    Private Sub save_hyoujimoi()
+    Private Sub save_hyoujimoji()
         Dim result As DialogResult
-        Dim ret As String
-        Dim t_min As Integer
+        Dim fnam As String
+        Dim col As Integer
         Dim i As Integer
         Dim buffer As String
 
@@ -152,36 +150,34 @@ error_end:
             me_hide()
             Exit Sub
         End If
-        ret = SaveFileDialog1.FileName
+        fnam = SaveFileDialog1.FileName
 
 
         ' FileClose with no argument closes every open file number, so number 1 is free before it
         ' is reopened.
         FileClose()
-        FileOpen(1, ret, OpenMode.Output)
-        ' The loop stops one column short; after it, t_min holds the last column index, which is
+        FileOpen(1, fnam, OpenMode.Output)
+        ' The loop stops one column short; after it, col holds the last column index, which is
         ' written below without a line break and is left blank rather than given the default
         ' label.
-        For t_min = 0 To Form3.DataGridView2.ColumnCount - 2
-            buffer = Form3.DataGridView2.Item(t_min, 0).Value
+        For col = 0 To Form3.DataGridView2.ColumnCount - 2
+            buffer = Form3.DataGridView2.Item(col, 0).Value
             buffer = RTrim(LTrim(buffer))
             ' A blank cell gets the default label in the grid as well as in the file, so both
             ' match after saving.
             If Len(buffer) = 0 Then
-                Form3.DataGridView2.Item(t_min, 0).Value = Form1.Label32.Text
+                Form3.DataGridView2.Item(col, 0).Value = Form1.Label32.Text
                 buffer = Form1.Label32.Text
             End If
             Print(1, buffer & vbCrLf)
         Next
-        buffer = Form3.DataGridView2.Item(t_min, 0).Value
+        buffer = Form3.DataGridView2.Item(col, 0).Value
         buffer = RTrim(LTrim(buffer))
         If Len(buffer) = 0 Then
-            Form3.DataGridView2.Item(t_min, 0).Value = ""
+            Form3.DataGridView2.Item(col, 0).Value = ""
             buffer = ""
         End If
         Print(1, buffer)
-        buffer = Form3.DataGridView2.Item(t_min, 0).Value
-        buffer = RTrim(LTrim(buffer))
         FileClose(1)
 
         MsgBox("保存しました")
