@@ -203,7 +203,7 @@ Form4_not_loaded:
 
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
+    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Me.Enabled = False
         MsgBox("◆「塗った」と判定するための、楕円の面積に対する塗りつぶし面積の割合を指定します。" & vbCrLf & vbCrLf & _
                "　この値が１００％のときには隙間なく完全に塗りつぶした楕円のみ「塗った」と判定されます。" & vbCrLf & vbCrLf & _

@@ -109,7 +109,7 @@ Partial Public Class Form1
         Dim target_i As Integer
         Dim target_j As Integer
 
-        Dim Contine_flg As Boolean
+        Dim continue_flg As Boolean
 
         Dim rotat As Integer
 
@@ -127,7 +127,7 @@ Partial Public Class Form1
 
         img = Form2.pctSource.Image
 
-        Contine_flg = False
+        continue_flg = False
 
         rotat = 0
 
@@ -160,7 +160,7 @@ Partial Public Class Form1
 
         Else
 
-            If Contine_flg = False Then
+            If continue_flg = False Then
 
                 ' Neither pattern matched, so the image is turned 90 degrees.
                 img = New Bitmap(img)
