@@ -34,7 +34,6 @@ Partial Public Class Form1
         Dim data_no As Integer, data_col As Integer, x_sa As Integer, match_count As Integer
         Dim black_hindo As Integer, mojiretu_count As Integer, mark_sheet_no_in As Integer
         Dim max_color As Object, prev_groupe As Object
-        Dim lp_dr_PixelFormat As System.Drawing.Imaging.PixelFormat
         Dim p_y As Integer, pixel_R As Integer
         Dim dots As New String("."c, 100)
         Dim sei_count As Integer, tokuten_ritu As Double, ev As String, d12 As String
@@ -55,8 +54,7 @@ Partial Public Class Form1
             My.Forms.Form2.Visible = False
         End If
         lp_dr = CType(Me.pctSource.Image, System.Drawing.Bitmap)
-        lp_dr_PixelFormat = lp_dr.PixelFormat
-        If lp_dr_PixelFormat = System.Drawing.Imaging.PixelFormat.Format24bppRgb Then
+        If lp_dr.PixelFormat = System.Drawing.Imaging.PixelFormat.Format24bppRgb Then
             '元データが24ビットの場合()
             henkan_flg = False
         End If

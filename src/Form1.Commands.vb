@@ -49,7 +49,6 @@ Partial Public Class Form1
         Dim moto(13) As String
         Dim saki(13) As String
         Dim i As Integer
-        Dim hyouji As String
         doonce = False
 
         moto(4) = "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ"
@@ -87,10 +86,7 @@ Partial Public Class Form1
         ComboBox1.Items.Clear()
         ' The combo box index matches the moto index, so the order of the entries matters.
         For i = 0 To 13
-
-            hyouji = moto(i)
-
-            ComboBox1.Items.Add(hyouji)
+            ComboBox1.Items.Add(moto(i))
         Next
         System.Windows.Forms.Application.DoEvents()
         Button1.Enabled = False

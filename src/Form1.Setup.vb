@@ -295,14 +295,12 @@ errorhandler:
 
         Dim wchk As Boolean
         Dim read_flg As Boolean
-        Dim wx As Integer
 
         wchk = False
         read_flg = False
 
         For k = 1 To 86
-            wx = k
-            s1 = "00" + RTrim(LTrim(Str(wx)))
+            s1 = "00" + RTrim(LTrim(Str(k)))
             s1 = s1.Substring(Len(s1) - 2, 2)
             s4 = def_drv + "\org_mark_sheet_data_00" + s1 + ".txt"
             s1 = program_data_folder & "\mark_sheet_data_00" & s1 & ".txt"
