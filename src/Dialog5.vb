@@ -89,6 +89,8 @@ nomal_end:
         ' The grid is only ever widened here, never narrowed, so columns past the loaded labels
         ' keep their old values.
         If Form3.DataGridView2.ColumnCount < ListBox1.Items.Count() Then
+            ' Mono's grid adds no cells to the new row while the current cell is on it.
+            Form3.DataGridView2.CurrentCell = Nothing
             Form3.DataGridView2.ColumnCount = ListBox1.Items.Count()
         End If
         For col = 0 To ListBox1.Items.Count - 1

@@ -736,6 +736,9 @@ L4:
         ' 1010 columns.
         If Form3.DataGridView2.ColumnCount < groupe_count + 21 Then
             'ColumnCount = 列の数()
+            ' Mono's grid adds no cells to the new row while the current cell is on it, so the
+            ' current cell is taken off before each widening.
+            Form3.DataGridView2.CurrentCell = Nothing
             If mark_sheet_no = 513 Then
                 x_sa = Form3.DataGridView2.ColumnCount
                 For ii = x_sa To 1009
@@ -911,6 +914,7 @@ L7:
         End If
         '読み込み終了()
         If Form3.DataGridView2.ColumnCount < data_col + 2 Then
+            Form3.DataGridView2.CurrentCell = Nothing
             Form3.DataGridView2.ColumnCount = data_col + 2
         End If
         Form3.DataGridView2.CurrentCell = Form3.DataGridView2(0, Form3.DataGridView2.RowCount - 1)

@@ -41,6 +41,15 @@ Public Class FormTests
         Ui(Sub() Forms.Dialog3.CheckBox4.Checked = False)
         Act(Sub() F1.読取データ保存WToolStripMenuItem.PerformClick(), Pick(csv & "3"), Press("OK"))
         Assert.StartsWith("""3"",""1"",""4""", File.ReadAllLines(csv & "3")(1))
+        ' Sheet 13 (3 questions of 3 choices), then sheet 1 (5 questions), which widens the grid.
+        Fresh()
+        Dim org = File.ReadAllLines(Path.Combine(Work, "org_mark_sheet_data_0001.txt"))
+        File.WriteAllText(DataFolder & "/mark_sheet_data_0002.txt", "1,Rakuraku_Mark_Sheet_Data,13,3," & org(4) & "," & org(5) & ",3,9,1,1,1,2,2,2,3,3,3,20,22,24,20,22,24,20,22,24,3,3,3,5,5,5,7,7,7,999")
+        Act(Sub() F1.Button3.PerformClick(), Pick(Sheet("s13.png", "213", {"1", "2", "3"}, sheetNo:=13), Sheet("s407.png", "407", {"3", "2", "1", "4", "2"})), Press("OK"))
+        Act(Sub() F1.読取データ保存WToolStripMenuItem.PerformClick(), Pick(csv & "4"), Press("OK"))
+        lines = File.ReadAllLines(csv & "4")
+        Assert.EndsWith("""3"",""2"",""1"",""4"",""2"","""",", lines(3))
+        Assert.All(lines, Sub(l) Assert.Equal(lines(0).Count(Function(c) c = ","c), l.Count(Function(c) c = ","c)))
     End Sub
 
     <Fact>
